@@ -12,7 +12,7 @@ class License
     #region Dll calls
 
     [DllImport("kernel32.dll", EntryPoint = "GetVolumeInformationA", CharSet = CharSet.Ansi)]
-    internal static extern bool GetVolumeInformation([MarshalAs(UnmanagedType.AnsiBStr)] string FileNmae, System.Text.StringBuilder VolumeNameBuffer, int VolumeNameSize, ref uint VolumeSerialNumber, ref uint MaxComponentLength, ref uint FileSystemFlags, System.Text.StringBuilder FileSystemNameBuffer, int FileSystemNameBufferLength);
+    internal static extern bool GetVolumeInformation([MarshalAs(UnmanagedType.LPStr)] string FileNmae, System.Text.StringBuilder VolumeNameBuffer, int VolumeNameSize, ref uint VolumeSerialNumber, ref uint MaxComponentLength, ref uint FileSystemFlags, System.Text.StringBuilder FileSystemNameBuffer, int FileSystemNameBufferLength);
 
     #endregion
 
