@@ -3719,10 +3719,10 @@ namespace USB
         Byte SetEEP_CrtlArray(Boolean Write, Byte DevType, Byte SlaveAddr, int EEPPointer, int ByteCnt, ref Byte[] Buffer)
         {
             Byte Index = 0;
-            // Types 0..4 get the EEP1B bus code and types 5..9 get EEP2B. Types 7..9 send the
-            // pointer's high byte as a separate address byte, while 4..6 fold it into the slave
-            // address.
-            if (DevType < 5)
+            // Types 0..6 use one pointer byte and get the EEP1B bus code, types 7..9 use two
+            // and get EEP2B. Types 7..9 send the pointer's high byte as a separate address byte,
+            // while 4..6 fold it into the slave address.
+            if (DevType < 7)
                 Buffer[0] = (byte)EEP1B;
             else
                 Buffer[0] = (byte)EEP2B;
