@@ -1185,10 +1185,11 @@ namespace USB
                     }
                     if (ByteCount > 0)
                     {
-                        // The loop runs ByteCount - 1 times starting at character 7.
-                        for (int i = 0; i < (ByteCount - 1); i++)
+                        // The loop copies ByteCount data bytes, which start at character 9
+                        // after the record type.
+                        for (int i = 0; i < ByteCount; i++)
                         {
-                            Buffer[Addr] = Convert.ToByte(strHex.Substring(7 + (2 * i), 2), 16);
+                            Buffer[Addr] = Convert.ToByte(strHex.Substring(9 + (2 * i), 2), 16);
                             ++Addr;
                         }
                     }
