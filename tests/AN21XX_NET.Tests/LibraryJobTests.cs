@@ -220,6 +220,8 @@ namespace AN21XX_NET.Tests
 			usb.InterruptEX0 += dev => { ex0 = dev; raised.Signal(); };
 			usb.InterruptEX1 += dev => { ex1 = dev; raised.Signal(); };
 			User.Enable(usb, 1, MC_Modi.IMode_2);
+			// all pins inputs first: the board keeps its ports across an enable
+			usb.SetPortDir(1, Ports.PortC, 0);
 			usb.SetInterrupt(1, Interrupt.EX0, Interrupt.IntEnabled);
 			usb.SetInterrupt(1, Interrupt.EX1, Interrupt.IntEnabled);
 			// INT0# and INT1# (pins 2 and 3 of port C) become outputs at 0: both fall

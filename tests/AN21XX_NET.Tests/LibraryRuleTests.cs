@@ -197,6 +197,7 @@ namespace AN21XX_NET.Tests
 			usb.InterruptEX0 += dev => { ex0++; raised.Set(); };
 			usb.InterruptEX1 += dev => ex1++;
 			User.Enable(usb, 0, MC_Modi.IMode_2);
+			usb.SetPortDir(0, Ports.PortC, 0);
 			usb.SetInterrupt(0, Interrupt.EX1, Interrupt.IntEnabled);
 			usb.SetInterrupt(0, Interrupt.EX1, Interrupt.IntDisabled);
 			usb.SetInterrupt(0, Interrupt.EX0, Interrupt.IntEnabled);
