@@ -170,6 +170,7 @@ static void command(Board *b, const unsigned char *c, size_t n)
 {
 	size_t count = n >= 6 ? c[3] + 256u * c[4] + 65536u * c[5] : 0, i;
 	unsigned slave;
+	int answers;
 	Slave *s;
 	if (n < 2) return;
 	switch (c[0]) {
@@ -198,7 +199,7 @@ static void command(Board *b, const unsigned char *c, size_t n)
 		if (n < 3) return;
 		slave = c[2] & 0xFE;
 		s = &b->i2c[slave >> 1];
-		int answers = (slave >= 0x40 && slave <= 0x4F) || (slave >= 0xA0 && slave <= 0xBF);
+		answers = (slave >= 0x40 && slave <= 0x4F) || (slave >= 0xA0 && slave <= 0xBF);
 		if (c[1] == 0) reply(b, i2cByte(s, 0), answers);
 		else if (c[1] == 6 && n >= 4) {
 			if (answers) i2cStore(s, c + 3, 1);
