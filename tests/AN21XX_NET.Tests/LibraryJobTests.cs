@@ -30,6 +30,9 @@ namespace AN21XX_NET.Tests
 			return path;
 		}
 
+		/// <summary>Bytes of each EEPType, C00 to C256.</summary>
+		internal static readonly int[] EepromSizes = { 16, 128, 256, 512, 1024, 2048, 4096, 8192, 16384, 32768 };
+
 		static byte[] Pattern(int count, int seed)
 		{
 			return Enumerable.Range(0, count).Select(i => (byte)(i * 7 + seed)).ToArray();
@@ -176,12 +179,11 @@ namespace AN21XX_NET.Tests
 		[Fact]
 		public void Eeprom_ByteAndBlockReadBackForEveryType()
 		{
-			int[] sizes = { 16, 128, 256, 512, 1024, 2048, 4096, 8192, 16384, 32768 };
 			User.Enable(usb, 0, MC_Modi.IMode_2);
 			for (byte type = EEPType.C00; type <= EEPType.C256; type++)
 			{
-				usb.EEP_Write(0, type, 0xA0, sizes[type] - 1, (byte)(type + 100));
-				Assert.Equal(type + 100, usb.EEP_Read(0, type, 0xA0, sizes[type] - 1));
+				usb.EEP_Write(0, type, 0xA0, EepromSizes[type] - 1, (byte)(type + 100));
+				Assert.Equal(type + 100, usb.EEP_Read(0, type, 0xA0, EepromSizes[type] - 1));
 				byte[] block = Pattern(12, type), back = new byte[12];
 				usb.EEP_Write(0, type, 0xA0, 0, block);
 				usb.EEP_Read(0, type, 0xA0, 0, ref back);

@@ -155,13 +155,12 @@ namespace AN21XX_NET.Tests
 		[Fact]
 		public void EepromBlocks_CrossingWritePagesAnd256ByteBlocks_ReadBack()
 		{
-			int[] sizes = { 16, 128, 256, 512, 1024, 2048, 4096, 8192, 16384, 32768 };
 			User.Enable(usb, 0, MC_Modi.IMode_2);
 			for (byte type = EEPType.C01; type <= EEPType.C256; type++)
 			{
 				// the first chunk is the last byte of a write page (and of a 256-byte block)
-				int pointer = sizes[type] > 256 ? 255 : 15;
-				byte[] block = Enumerable.Range(0, Math.Min(300, sizes[type] - pointer)).Select(i => (byte)(i + type)).ToArray();
+				int pointer = LibraryJobTests.EepromSizes[type] > 256 ? 255 : 15;
+				byte[] block = Enumerable.Range(0, Math.Min(300, LibraryJobTests.EepromSizes[type] - pointer)).Select(i => (byte)(i + type)).ToArray();
 				byte[] back = new byte[block.Length];
 				usb.EEP_Write(0, type, 0xA2, pointer, block);
 				usb.EEP_Read(0, type, 0xA2, pointer, ref back);
