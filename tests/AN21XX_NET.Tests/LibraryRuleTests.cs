@@ -207,5 +207,20 @@ namespace AN21XX_NET.Tests
 			Assert.Equal(1, ex0);
 			Assert.Equal(0, ex1);
 		}
+
+		[Fact]
+		public void Poll_RaisesOnlySubscribedEvents()
+		{
+			AutoResetEvent raised = new AutoResetEvent(false);
+			usb.IntRefreshTime = 50;
+			usb.InterruptEX1 += dev => raised.Set();
+			User.Enable(usb, 0, MC_Modi.IMode_2);
+			usb.SetPortDir(0, Ports.PortC, 0);
+			usb.SetInterrupt(0, Interrupt.EX0, Interrupt.IntEnabled);
+			usb.SetInterrupt(0, Interrupt.EX1, Interrupt.IntEnabled);
+			// both pins fall, and EX0 has no subscriber
+			usb.SetPortDir(0, Ports.PortC, Pins.Pin2 | Pins.Pin3);
+			Assert.True(raised.WaitOne(5000));
+		}
 	}
 }

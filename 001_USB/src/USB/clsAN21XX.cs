@@ -3608,13 +3608,12 @@ namespace USB
                         }
                         else
                         {
-                            // Each event is invoked only when the device reports the bit. The null
-                            // checks above apply only to the whole round, so one event with no
-                            // subscriber still gets raised when its bit is reported.
-                            if ((Buffer[0] & 1) == 1)
+                            // Each event is invoked only when the device reports the bit and the
+                            // event has a subscriber.
+                            if (((Buffer[0] & 1) == 1) && A)
                                 InterruptEX0(I);
 
-                            if ((Buffer[0] & 2) == 2)
+                            if (((Buffer[0] & 2) == 2) && B)
                                 InterruptEX1(I);
                         }
                     }
