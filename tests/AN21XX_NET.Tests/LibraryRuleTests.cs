@@ -209,7 +209,7 @@ namespace AN21XX_NET.Tests
 		}
 
 		[Fact]
-		public void Poll_RaisesOnlySubscribedEvents()
+		public void Poll_RaisesOnlySubscribedEvents_AndGoesOnAfterAThrownError()
 		{
 			AutoResetEvent raised = new AutoResetEvent(false);
 			usb.IntRefreshTime = 50;
@@ -220,6 +220,16 @@ namespace AN21XX_NET.Tests
 			usb.SetInterrupt(0, Interrupt.EX1, Interrupt.IntEnabled);
 			// both pins fall, and EX0 has no subscriber
 			usb.SetPortDir(0, Ports.PortC, Pins.Pin2 | Pins.Pin3);
+			Assert.True(raised.WaitOne(5000));
+
+			usb.SetPortDir(0, Ports.PortC, 0);
+			usb.ThrowException = true;
+			Assert.Throws<DeviceException>(() => usb.SetInterrupt(0, 2, true));
+			// with no further call of usb, a second user of the board lowers INT1#
+			clsAN21XX other = new clsAN21XX();
+			User.Enable(other, 0, MC_Modi.IMode_2);
+			other.SetPortDir(0, Ports.PortC, Pins.Pin3);
+			other.SetAllDisabled();
 			Assert.True(raised.WaitOne(5000));
 		}
 	}

@@ -3896,7 +3896,10 @@ namespace USB
                 }
 
                 // DeviceException carries the device number, the raw error value and the message.
-                // The empty Exception passed as the first argument has no message or stack.
+                // The empty Exception passed as the first argument has no message or stack. The
+                // throw skips the caller's own Timer1.Enabled = true, so the timer is turned back
+                // on here.
+                Timer1.Enabled = true;
                 throw new DeviceException(newEx, DevNum, ErrorNumber, strMsg);
             }
         }
