@@ -232,5 +232,32 @@ namespace AN21XX_NET.Tests
 			other.SetAllDisabled();
 			Assert.True(raised.WaitOne(5000));
 		}
+
+		[Fact]
+		public void Poll_WaitsForTheRunningCall()
+		{
+			AutoResetEvent inHandler = new AutoResetEvent(false), go = new AutoResetEvent(false);
+			usb.IntRefreshTime = 50;
+			// a slow handler of device 0 holds the poll before it reaches device 1
+			usb.InterruptEX0 += dev => { if (dev == 0) { inHandler.Set(); go.WaitOne(5000); } };
+			User.Enable(usb, 0, MC_Modi.IMode_2);
+			User.Enable(usb, 1, MC_Modi.IMode_2);
+			usb.SetPortDir(1, Ports.PortC, 0);
+			usb.SetInterrupt(0, Interrupt.EX0, Interrupt.IntEnabled);
+			usb.SetInterrupt(1, Interrupt.EX0, Interrupt.IntEnabled);
+			byte[] block = new byte[60000];
+			for (int round = 0; round < 20; round++)
+			{
+				usb.SetPortDir(0, Ports.PortC, 0);
+				usb.SetPortDir(0, Ports.PortC, Pins.Pin2);
+				Assert.True(inHandler.WaitOne(5000));
+				go.Set();
+				for (int i = 0; i < 50; i++)
+				{
+					usb.I2C_Read(1, 0x60, ref block);
+					Assert.Equal(IError.Err_AI2CNotAck, usb.I_Error);
+				}
+			}
+		}
 	}
 }

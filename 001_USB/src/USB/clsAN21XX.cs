@@ -2,6 +2,7 @@ using System;
 using System.Timers;
 using System.IO;
 using System.Text;
+using System.Runtime.CompilerServices;
 
 namespace USB
 {
@@ -207,15 +208,16 @@ namespace USB
         /// <seealso cref="DownLoadHexFile"/>
         /// <seealso cref="GetDeviceEnabled"/>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void SetDeviceEnabled(Byte DevNum, String DrvName, Byte MC_Mode, String ID, String Key)
         {
             // The firmware image is an 8 KB RAM image (0x2000). In modes 1..6 the whole buffer is
             // written starting at address 0.
             Byte[] Buffer = new Byte[0x2000];
             UsbDeviceDescriptor usbDD = new UsbDeviceDescriptor();
-            // Every public method stops the interrupt timer while it talks to the device, so the
-            // poll never interleaves its own commands with an ongoing transfer. Each exit path
-            // turns the timer back on.
+            // Every public method stops the interrupt timer while it talks to the device, and
+            // holds the object's lock as the poll does, so the poll never interleaves its own
+            // commands with an ongoing transfer. Each exit path turns the timer back on.
             Timer1.Enabled = false;
             // License.Scan runs before any argument checks.
             License.Scan(ID, Key, 0xF1);
@@ -341,6 +343,7 @@ namespace USB
         ///   MessageBox.Show("Aktueller Mode: " + Mode);</code></example>
         /// <seealso cref="SetDeviceEnabled"/>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public Boolean GetDeviceEnabled(Byte DevNum, ref Byte MC_Mode)
         {
             Timer1.Enabled = false;
@@ -372,6 +375,7 @@ namespace USB
         /// <seealso cref="SetDeviceEnabled"/>
         /// <seealso cref="SetAllDisabled"/>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void SetDeviceDisabled(Byte DevNum)
         {
             // After the slot is closed, the remaining slots are scanned. When none is enabled,
@@ -414,6 +418,7 @@ namespace USB
         /// <example><code>USB1.SetAllDisabled()</code></example>
         /// <seealso cref="SetDeviceDisabled"/>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void SetAllDisabled()
         {
             // Runs without stopping the timer and without argument checks. The finalizer uses it
@@ -434,6 +439,7 @@ namespace USB
         ///<param name="usbDD">USB-Device-Descriptionsstructure</param>
         ///<example><code>USB1.GetDeviceDescriptor(0, ref usbDD)</code></example>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void GetDeviceDescriptor(Byte DevNum, ref UsbDeviceDescriptor usbDD)
         {
             Timer1.Enabled = false;
@@ -465,6 +471,7 @@ namespace USB
         ///<param name="PipeNum">Pipe-Number (0..15)</param>
         ///<example><code>USB1.AbortPipe(0, 12)</code></example>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void AbortPipe(Byte DevNum, Byte PipeNum)
         {
             Timer1.Enabled = false;
@@ -504,6 +511,7 @@ namespace USB
         ///<param name="PipeNum">Pipe-Number (0..15)</param>
         ///<example><code>USB1.ResetPipe(3, 8)</code></example>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void ResetPipe(Byte DevNum, Byte PipeNum)
         {
             Timer1.Enabled = false;
@@ -541,6 +549,7 @@ namespace USB
         ///<param name="Setting">Alternate setting for an interface (0..15)</param>
         ///<example><code>USB1.SetInterface(0, 1, 3)</code></example>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void SetInterface(Byte DevNum, Byte InterfaceNum, Byte Setting)
         {
             Timer1.Enabled = false;
@@ -584,6 +593,7 @@ namespace USB
         ///<example><code>USB1.RAM_Read(0, 8132)</code></example>
         ///<returns>Bytewert</returns>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public Byte RAM_Read(Byte DevNum, int RamAddr)
         {
             Byte Data = 0;
@@ -646,6 +656,7 @@ namespace USB
         ///<param name="bArray">Array of Byte (Dimension 2...1024)</param>
         ///<example><code>USB1.RAM_Read(0, 8200, ref bArray)</code></example>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void RAM_Read(Byte DevNum, int RamAddr, ref Byte[] bArray)
         {
             int Cnt = 0;
@@ -715,6 +726,7 @@ namespace USB
         ///<param name="Data">Byte</param>
         ///<example><code>USB1.RAM_Write(0, 4000, 123)</code></example>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void RAM_Write(Byte DevNum, int RamAddr, Byte Data)
         {
             Timer1.Enabled = false;
@@ -767,6 +779,7 @@ namespace USB
         ///<param name="bArray">Array of Byte (Dimension 2...8192)</param>
         ///<example><code>USB1.RAM_Write(1, 3000, bArray)</code></example>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void RAM_Write(Byte DevNum, int RamAddr, Byte[] bArray)
         {
             int Cnt = 0;
@@ -831,6 +844,7 @@ namespace USB
         ///<example><code>Wert = USB1.Bulk_Read(1, 11)</code></example>
         ///<returns>Byte</returns>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public Byte Bulk_Read(Byte DevNum, Byte PipeNum)
         {
             Byte Data = 0;
@@ -879,6 +893,7 @@ namespace USB
         ///<param name="bArray">Array of Byte (Dimension 2...65535)</param>
         ///<example><code>USB1.Bulk_Read(1, 6, ref bArray)</code></example>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void Bulk_Read(Byte DevNum, Byte PipeNum, ref Byte[] bArray)
         {
             int Cnt = 0;
@@ -936,6 +951,7 @@ namespace USB
         ///<param name="Data">Byte</param>
         ///<example><code>USB1.Bulk_Write(0, 10, MyByte)</code></example>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void Bulk_Write(Byte DevNum, Byte PipeNum, Byte Data)
         {
             Timer1.Enabled = false;
@@ -981,6 +997,7 @@ namespace USB
         ///<param name="bArray">Array of Byte (Dimension 2...65535)</param>
         ///<example><code>USB1.Bulk_Write(1, 8, bArray)</code></example>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void Bulk_Write(Byte DevNum, Byte PipeNum, Byte[] bArray)
         {
             int Cnt = 0;
@@ -1032,6 +1049,7 @@ namespace USB
         ///<param name="BinFile">BIN-Dateiname = File mit vorbereiteten Bytes, nicht als Text lesbar (max. 8192 Bytes)</param>
         ///<example><code>USB1.DownLoadBinFile(1, "NewFirmware.bin")</code></example>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void DownLoadBinFile(Byte DevNum, String BinFile)
         {
             Byte[] Buffer = null;
@@ -1120,6 +1138,7 @@ namespace USB
         ///<param name="HexFile">HEX-Dateiname = File mit vorbereiteten Bytes im Textformat</param>
         ///<example><code>USB1.DownLoadHexFile(1, "NewFirmware.hex")</code></example>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void DownLoadHexFile(Byte DevNum, String HexFile)
         {
             String strHex = "";
@@ -1225,6 +1244,7 @@ namespace USB
         ///<example><code>USB1.PB_Write(12, Addr, Byte)</code></example>
         ///<remarks>Voraussetzung: Device muss im Modus 1 oder 3 oder 5 betrieben werden</remarks>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void PB_Write(Byte DevNum, Byte Addr, Byte Data)
         {
             Byte[] Buffer = new Byte[10];
@@ -1283,6 +1303,7 @@ namespace USB
         ///<param name="Data">Byte</param>
         ///<example><code>USB1.PB_Write(13, Byte)</code></example>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void PB_Write(Byte DevNum, Byte Data)
         {
             Byte[] Buffer = new Byte[10];
@@ -1339,6 +1360,7 @@ namespace USB
         ///<example><code>USB1.PB_Write(0, 30, bArray)</code></example>
         ///<remarks>Voraussetzung: Device muss im Modus 1 oder 3 oder 5 betrieben werden</remarks>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void PB_Write(Byte DevNum, Byte Addr, Byte[] bArray)
         {
             Byte[] Buffer = new Byte[10];
@@ -1434,6 +1456,7 @@ namespace USB
         ///<example><code>USB1.PB_WriteInc(15, 3, bArray)</code></example>
         ///<remarks>Method works only in Mode 1</remarks>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void PB_WriteInc(Byte DevNum, Byte Addr, Byte[] bArray)
         {
             Byte[] Buffer = new Byte[10];
@@ -1510,6 +1533,7 @@ namespace USB
         ///<example><code>USB1.PB_Write(9, bArray)</code></example>
         ///<remarks>Works only in modus 2 or 4</remarks>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void PB_Write(Byte DevNum, Byte[] bArray)
         {
             Byte[] Buffer = new Byte[10];
@@ -1599,6 +1623,7 @@ namespace USB
         ///<remarks>Method works only in Modus 1, 3 and 5</remarks>
         ///<returns>Byte</returns>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public Byte PB_Read(Byte DevNum, Byte Addr)
         {
             Byte[] Buffer = new Byte[10];
@@ -1659,6 +1684,7 @@ namespace USB
         ///<remarks>Method works only in Modus 2 and 4</remarks>
         ///<returns>Byte</returns>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public Byte PB_Read(Byte DevNum)
         {
             Byte[] Buffer = new Byte[10];
@@ -1719,6 +1745,7 @@ namespace USB
         ///<example><code>USB1.PB_Read(1, 15, ref bArray)</code></example>
         ///<remarks>Method works only in Modus 1, 3 and 5</remarks>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void PB_Read(Byte DevNum, Byte Addr, ref Byte[] bArray)
         {
             Byte[] Buffer = new Byte[10];
@@ -1804,6 +1831,7 @@ namespace USB
         ///<example><code>USB1.PB_ReadInc(4, 5, ref bArray)</code></example>
         ///<remarks>Method works only in modus 1</remarks>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void PB_ReadInc(Byte DevNum, Byte Addr, ref Byte[] bArray)
         {
             Byte[] Buffer = new Byte[10];
@@ -1880,6 +1908,7 @@ namespace USB
         ///<param name="DevNum">Device number of the USB-Device (0..31)</param>
         ///<param name="bArray">Byte array (Dimension 2..16777215)</param>
         ///<example><code>USB1.PB_Read(0, ref bArray)</code></example>
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void PB_Read(Byte DevNum, ref Byte[] bArray)
         {
             Byte[] Buffer = new Byte[10];
@@ -1966,6 +1995,7 @@ namespace USB
         ///<param name="Delay">nop's delay for an delayed clock (0..7)</param>
         ///<example><code>USB1.SetClockDelay(15, 3)</code></example>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void SetClockDelay(Byte DevNum, Byte Delay)
         {
             Byte[] Buffer = new Byte[10];
@@ -2022,6 +2052,7 @@ namespace USB
         ///<example><code>Byte = USB1.I2C_Read(13, 130)</code></example>
         ///<returns>Byte</returns>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public Byte I2C_Read(Byte DevNum, Byte SlaveAddr)
         {
             Byte[] Buffer = new Byte[10];
@@ -2090,6 +2121,7 @@ namespace USB
         ///<param name="bArray">Byte array (Dimension 2..65535)</param>
         ///<example><code>USB1.I2C_Read(12, 130, ref bArray)</code></example>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void I2C_Read(Byte DevNum, Byte SlaveAddr, ref Byte[] bArray)
         {
             Byte[] Buffer = new Byte[10];
@@ -2167,6 +2199,7 @@ namespace USB
         ///<param name="Data">Byte</param>
         ///<example><code>USB1.I2C_Write(14, 130, byte)</code></example>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void I2C_Write(Byte DevNum, Byte SlaveAddr, Byte Data)
         {
             Byte[] Buffer = new Byte[10];
@@ -2229,6 +2262,7 @@ namespace USB
         ///<param name="bArray">Byte array (Dimension 2..65535)</param>
         ///<example><code>USB1.I2C_Write(12, 130, bArray)</code></example>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void I2C_Write(Byte DevNum, Byte SlaveAddr, Byte[] bArray)
         {
             Byte[] Buffer = new Byte[10];
@@ -2307,6 +2341,7 @@ namespace USB
         ///<param name="EEPPointer">Addresse im EEPROM</param>
         ///<example><code>USB1.EEP_Read(0, 3, 0, 13)</code></example>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public Byte EEP_Read(Byte DevNum, Byte EEPROM, Byte SlaveAddr, int EEPPointer)
         {
             Byte[] Buffer = new Byte[10];
@@ -2394,6 +2429,7 @@ namespace USB
         ///<param name="bArray">Byte array (Dimension 2..Grösse des Bausteins in Bytes)</param>
         ///<example><code>USB1.EEP_Read(0, 4, 0, 10, ref bArray)</code></example>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void EEP_Read(Byte DevNum, Byte EEPROM, Byte SlaveAddr, int EEPPointer, ref Byte[] bArray)
         {
             Byte[] Buffer = new Byte[10];
@@ -2578,6 +2614,7 @@ namespace USB
         ///<param name="Data">Byte</param>
         ///<example><code>USB1.EEP_Write(0, 3, 0, 3, Byte)</code></example>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void EEP_Write(Byte DevNum, Byte EEPROM, Byte SlaveAddr, int EEPPointer, Byte Data)
         {
             Byte[] Buffer = new Byte[10];
@@ -2661,6 +2698,7 @@ namespace USB
         ///<param name="bArray">Byte array</param>
         ///<example><code>USB1.EEP_Write(0, 1, 0, 31, bArray)</code></example>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void EEP_Write(Byte DevNum, Byte EEPROM, Byte SlaveAddr, int EEPPointer, Byte[] bArray)
         {
             Byte[] Buffer = new Byte[10];
@@ -2844,6 +2882,7 @@ namespace USB
         ///<param name="Pins">High: Pin als Ausgang</param>
         ///<example><code>USB1.SetPortDir(15, 1, 0x0F)</code></example>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void SetPortDir(Byte DevNum, Byte PortName, Byte Pins)
         {
             Byte[] Buffer = new Byte[10];
@@ -2942,6 +2981,7 @@ namespace USB
         ///<param name="PortValue">Zu setzender Portwert</param>
         ///<example><code>USB1.SetPort(3, 1, 0x0F)</code></example>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void SetPort(Byte DevNum, Byte PortName, Byte PortValue)
         {
             Byte[] Buffer = new Byte[10];
@@ -3035,6 +3075,7 @@ namespace USB
         ///<example><code>USB1.ReadPort(0, 1)</code></example>
         ///<returns>Byte</returns>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public Byte ReadPort(Byte DevNum, Byte PortName)
         {
             Byte[] Buffer = new Byte[10];
@@ -3124,6 +3165,7 @@ namespace USB
         ///<param name="Pin">Bitmaske des Pins (0x01, 0x02 .. 0x80)</param>
         ///<example><code>USB1.SetPortPin(0, 1, 4)</code></example>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void SetPortPin(Byte DevNum, Byte PortName, Byte Pin)
         {
             Byte[] Buffer = new Byte[10];
@@ -3242,6 +3284,7 @@ namespace USB
         ///<param name="Pin">Bitmaske des Pins (0x01, 0x02 .. 0x80)</param>
         ///<example><code>USB1.ClearPortPin(0, 1, 4)</code></example>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void ClearPortPin(Byte DevNum, Byte PortName, Byte Pin)
         {
             Byte[] Buffer = new Byte[10];
@@ -3359,6 +3402,7 @@ namespace USB
         ///<param name="Pin">Bitmaske des Pins (0x01, 0x02 .. 0x80)</param>
         ///<returns>Werte: 0 = L/LOW | 1 = H/HIGH</returns>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public Byte ReadPortPin(Byte DevNum, Byte PortName, Byte Pin)
         {
             Byte[] Buffer = new Byte[10];
@@ -3500,6 +3544,7 @@ namespace USB
         ///<example><code>USB1.SetInterrupt(16, 1, true)</code></example>
         ///<remarks>Achtung: nach Aktivierung eine Ereignisroutine mit USB1.InterruptEX.. += new clsAN21XX.interrupt(MyClass.MethActivate) belegen</remarks>
         [CLSCompliant(true)]
+        [MethodImpl(MethodImplOptions.Synchronized)]
         public void SetInterrupt(Byte DevNum, Byte IntNum, bool State)
         {
             Byte[] Buffer = new Byte[10];
@@ -3564,11 +3609,13 @@ namespace USB
         }
 
         //Hilfsmethoden
+        [MethodImpl(MethodImplOptions.Synchronized)]
         private void OnTimedEvent(object source, ElapsedEventArgs e)
         {
             // Polls every enabled device that has an interrupt input switched on and raises
             // InterruptEX0 or InterruptEX1 for bits 0 and 1 of the reply. It runs on a thread-pool
-            // thread of System.Timers.Timer, so handlers run off the caller's thread.
+            // thread of System.Timers.Timer, so handlers run off the caller's thread. Like every
+            // public method it holds the object's lock, so a poll and a call never run at once.
             Byte[] Buffer = new Byte[10];
             Boolean A = false;
             Boolean B = false;
