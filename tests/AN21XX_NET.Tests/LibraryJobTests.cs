@@ -190,6 +190,10 @@ namespace AN21XX_NET.Tests
 				Assert.Equal(block, back);
 				Assert.Equal(IError.Err_No, usb.I_Error);
 			}
+			// the upper 256 bytes of a C04 are cells of their own
+			usb.EEP_Write(0, EEPType.C04, 0xA0, 300, 1);
+			usb.EEP_Write(0, EEPType.C04, 0xA0, 44, 2);
+			Assert.Equal(1, usb.EEP_Read(0, EEPType.C04, 0xA0, 300));
 		}
 
 		[Fact]

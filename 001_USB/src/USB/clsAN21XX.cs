@@ -2382,8 +2382,8 @@ namespace USB
                 return 0;
             }
 
-            // For reads, types 0..3 and 7..9 have page size 0 and are read in one transfer, while
-            // types 4..6 are read in 256-byte pages.
+            // For reads, types 0..2 and 7..9 have page size 0 and are read in one transfer, while
+            // types 3..6 are read in 256-byte pages.
             GetEEP_Sizes(EEPROM, false, ref EEPSize, ref PageSize);
             // The pointer must lie within the device size for the chosen type, for example 0..1023
             // for type 4.
@@ -3768,7 +3768,7 @@ namespace USB
             Byte Index = 0;
             // Types 0..6 use one pointer byte and get the EEP1B bus code, types 7..9 use two
             // and get EEP2B. Types 7..9 send the pointer's high byte as a separate address byte,
-            // while 4..6 fold it into the slave address.
+            // while 3..6 fold it into the slave address.
             if (DevType < 7)
                 Buffer[0] = (byte)EEP1B;
             else
@@ -3793,11 +3793,11 @@ namespace USB
                 case 0:
                 case 1:
                 case 2:
-                case 3:
                     break;
+                case 3:
                 case 4:
                     // Folds the high pointer bits into the slave address above the R/W bit,
-                    // clearing 1, 2 or 3 bits for types 4, 5 and 6. Example: type 5 with pointer
+                    // clearing 1, 2 or 3 bits for types 3..4, 5 and 6. Example: type 5 with pointer
                     // 0x2A0 and SlaveAddr 0xA0 gives (0xA1 & 0xF9) + 2*2 = 0xA5, with low address
                     // byte 0xA0.
                     Buffer[2] = (byte)((Buffer[2] & 0xFD) + (2 * (EEPPointer / 256)));
@@ -3824,8 +3824,8 @@ namespace USB
 
         /// <summary>
         /// Page sizes differ by direction. Writes use 0 for type 0, 16 for types 1..5, 32 for types
-        /// 6..7 and 64 for types 8..9. Reads use 0 for types 0..3 and 7..9 (a single transfer) and
-        /// 256 for types 4..6. Types above 9 leave EEPSize unchanged, so callers check EEPROM &gt;
+        /// 6..7 and 64 for types 8..9. Reads use 0 for types 0..2 and 7..9 (a single transfer) and
+        /// 256 for types 3..6. Types above 9 leave EEPSize unchanged, so callers check EEPROM &gt;
         /// 9 first.
         /// </summary>
         void GetEEP_Sizes(Byte DevType, Boolean DirWrite, ref int EEPSize, ref int PageSize)
@@ -3841,7 +3841,7 @@ namespace USB
             {
                 PageSize = 0;
                 if (DevType < 7) PageSize = 256;
-                if (DevType < 4) PageSize = 0;
+                if (DevType < 3) PageSize = 0;
             }
 
             switch (DevType)
