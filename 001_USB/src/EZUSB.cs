@@ -316,7 +316,7 @@ internal class EZUSB
 
         // used kernel32.API
         success = SaveGetUSBDescriptor(Handle, IOCTL_Ezusb_GET_DEVICE_DESCRIPTOR,
-                        ref Buffer, Marshal.SizeOf(usbDD), ref Buffer, Marshal.SizeOf(usbDD),
+                        ref Buffer, Marshal.SizeOf(Buffer), ref Buffer, Marshal.SizeOf(Buffer),
                         ref RetByte, 0);
 
         // copy to host
