@@ -50,7 +50,7 @@ namespace USB
     {
         /// <summary>
         /// Err_No is zero, so any nonzero result means at least one error. Err_DeviceHandle through
-        /// Err_InterruptNumber are single bits, so test each with AND, not equality.
+        /// Err_InterruptHandling are single bits, so test each with AND, not equality.
         /// </summary>
         public const int Err_No = 0x00;
         public const int Err_DeviceHandle = 0x01;
@@ -69,7 +69,7 @@ namespace USB
         public const int Err_EEPType = 0x2000;
         public const int Err_ClockDelay = 0x4000;
         public const int Err_InterruptNumber = 0x8000;
-        public const int Err_InterruptHandling = 0x16000;
+        public const int Err_InterruptHandling = 0x10000;
     }
 
     // Constants for EEPROM - Type

@@ -3646,10 +3646,10 @@ namespace USB
                         if ((m_IError & 0x10) == 0x10)
                         {
                             // A transfer failure inside the poll is reported with its own code,
-                            // 0x16000, in place of the accumulated bits. Because this runs on the
+                            // 0x10000, in place of the accumulated bits. Because this runs on the
                             // timer thread, an exception thrown here when ThrowException is set
                             // does not reach the code that called the library.
-                            m_IError = 0x16000;
+                            m_IError = 0x10000;
                             SetDeviceDisabled(I);
                             DeviceError(I, m_IError);
                         }
@@ -3937,8 +3937,8 @@ namespace USB
                     case 0x8000:
                         strMsg = "Interruptnummer ist unzulässig / konstant = 0x8000";
                         break;
-                    case 0x16000:
-                        strMsg = "Fehler bei Interrupt-Routine / konstant = 0x16000";
+                    case 0x10000:
+                        strMsg = "Fehler bei Interrupt-Routine / konstant = 0x10000";
                         break;
                 }
 
