@@ -1179,9 +1179,10 @@ namespace USB
                 return;
             }
 
+            System.IO.StreamReader objReader = null;
             try
             {
-                System.IO.StreamReader objReader = new System.IO.StreamReader(HexFile, Encoding.ASCII);
+                objReader = new System.IO.StreamReader(HexFile, Encoding.ASCII);
                 // Each line is parsed as a record ':' + 2 hex count + 4 hex address + data.
                 // Example: ":03000000020100FA" gives ByteCount 3 and Addr 0. Any parse failure,
                 // such as a short line, ends in the catch with error 0x800.
@@ -1217,6 +1218,9 @@ namespace USB
             }
             catch
             {
+                // A line that fails to parse leaves the reader open, so it is closed here.
+                if (objReader != null)
+                    objReader.Close();
                 m_IError |= 0x800;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
