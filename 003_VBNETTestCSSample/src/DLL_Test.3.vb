@@ -415,7 +415,7 @@ Partial Public Class DLL_Test
 		End If
 
 		'interrupt handling
-		If (err And 90112) = 90112 Then
+		If (err And 65536) = 65536 Then
 			Chck_Err_InterruptHandling.Checked = True
 		Else
 			Chck_Err_InterruptHandling.Checked = False
