@@ -1442,7 +1442,8 @@ namespace CS_Sample
 
 		/// <summary>
 		/// Shortens a path for display by replacing inner directories with " ... " until it fits
-		/// MaxDirLen. The result always starts with one space, so an empty path comes back as " ".
+		/// MaxDirLen or no directory is left to cut. The result always starts with one space, so an
+		/// empty path comes back as " ".
 		/// </summary>
 		public string CutPath(string OldPath, int MaxDirLen) 
 		{
@@ -1484,6 +1485,9 @@ namespace CS_Sample
 					}	
 				}	
 				if (SPos == 0) SPos = FPos;
+				// With fewer than two backslashes, or only " ... " left between the last two, no
+				// cut can shorten the path any more, and it is shown as it stands.
+				if (FPos == 0 || OutPath.Substring(SPos, MaxPos - SPos) == @"\ ... ") break;
 				// Example with MaxDirLen 30: "C:\Projekte\Firmware\Release\test.hex" (37) becomes
 				// "C:\Projekte\Firmware\ ... \test.hex" (35) and then "C:\Projekte\ ... \test.hex"
 				// (26). The method returns that string with a leading space.

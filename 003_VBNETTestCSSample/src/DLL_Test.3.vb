@@ -102,6 +102,11 @@ Partial Public Class DLL_Test
 			If Pos1 = 0 Then
 				Pos1 = Pos2
 			End If
+			' With fewer than two backslashes, or only " ... " left between the last two, no
+			' cut can shorten the path any more, and it is shown as it stands.
+			If Pos2 = 0 OrElse NewPath.Substring(Pos1, LastPos - Pos1) = "\ ... " Then
+				Exit While
+			End If
 			' Pos1 + 1 keeps the backslash at the cut point, so the ellipsis always sits
 			' between two backslashes.
 			NewPath = NewPath.Substring(0, Pos1 + 1) + " ... " + NewPath.Substring(LastPos, NewPath.Length - LastPos)

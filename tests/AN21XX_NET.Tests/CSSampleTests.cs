@@ -2,6 +2,7 @@ using System;
 using System.Drawing;
 using System.Linq;
 using System.IO;
+using System.Threading.Tasks;
 using System.Windows.Forms;
 using CS_Sample;
 using Xunit;
@@ -161,6 +162,16 @@ namespace AN21XX_NET.Tests
 		{
 			Assert.Equal(@" C:\Projekte\ ... \test.hex", program.CutPath(@"C:\Projekte\Firmware\Release\test.hex", 30));
 			Assert.Equal(@" C:\short\test.hex", program.CutPath(@"C:\short\test.hex", 30));
+			// a name too long by itself ends the cutting
+			string name = new string('x', 45) + ".hex";
+			Func<string, string> cut = path =>
+			{
+				Task<string> job = Task.Run(() => program.CutPath(path, 40));
+				Assert.True(job.Wait(5000));
+				return job.Result;
+			};
+			Assert.Equal(@" C:\" + name, cut(@"C:\" + name));
+			Assert.Equal(@" C:\ ... \" + name, cut(@"C:\Projekte\" + name));
 		}
 
 		[Fact]

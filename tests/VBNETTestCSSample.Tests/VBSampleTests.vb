@@ -140,6 +140,15 @@ Public Class VBSampleTests
 	Public Sub CutPath_CutsOneMoreDirectoryEachPass()
 		Assert.Equal(" C:\Projekte\ ... \test.hex", Program.CutPath("C:\Projekte\Firmware\Release\test.hex", 30))
 		Assert.Equal(" C:\ ... \test.hex", Program.CutPath("C:\Projekte\Firmware\Release\test.hex", 20))
+		' a name too long by itself ends the cutting
+		Dim Name As String = New String("x"c, 45) & ".hex"
+		Dim Cut As Func(Of String, String) = Function(Path As String)
+			Dim Job As Threading.Tasks.Task(Of String) = Threading.Tasks.Task.Run(Function() Program.CutPath(Path, 40))
+			Assert.True(Job.Wait(5000))
+			Return Job.Result
+		End Function
+		Assert.Equal(" C:\" & Name, Cut("C:\" & Name))
+		Assert.Equal(" C:\ ... \" & Name, Cut("C:\Projekte\" & Name))
 	End Sub
 
 	<Fact>
