@@ -1553,10 +1553,10 @@ namespace CS_Sample
 
 		private void BtnEnd_Click(object sender, System.EventArgs e)	
 		{
-			// Devices are disabled before Close() reaches the confirmation in DLL_Test_Closing.
-			// Answering No there keeps the form open with all devices already off.
-			AN21XX.SetAllDisabled();
+			// Devices are disabled only once the confirmation in DLL_Test_Closing has let the form
+			// close. Answering No there keeps the form open with its devices on.
 			Close();
+			if (IsDisposed) AN21XX.SetAllDisabled();
 		}
 	
 
@@ -2866,6 +2866,7 @@ namespace CS_Sample
 
 			if (openFileDialog1.ShowDialog() == DialogResult.OK)
 				fileName = openFileDialog1.FileName;
+			openFileDialog1.Dispose();
 			// CutPath runs before the empty check. A cancelled dialog gives "" and a display of "
 			// ", which the placeholder text then overwrites.
 			LblFileName.Text = CutPath(fileName,40);

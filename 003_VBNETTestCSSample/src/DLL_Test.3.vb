@@ -176,8 +176,10 @@ Partial Public Class DLL_Test
 
 	Private Sub BtnEnd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnEnd.Click
 		'beenden des Testes
-		AN21XX.SetAllDisabled()
+		' Devices are disabled only once the confirmation in DLL_Test_Closing has let the form
+		' close. Answering No there keeps the form open with its devices on.
 		Me.Close()
+		If Me.IsDisposed Then AN21XX.SetAllDisabled()
 	End Sub
 
 	Private Sub Chck_Err_DeviceHandle_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Chck_Err_DeviceHandle.CheckedChanged
