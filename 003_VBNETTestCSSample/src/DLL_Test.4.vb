@@ -627,6 +627,7 @@ Partial Public Class DLL_Test
         If OpenFileDialog.ShowDialog() = DialogResult.OK Then
             FileName = OpenFileDialog.FileName
         End If
+        OpenFileDialog.Dispose()
 
         LblFileName.Text = CutPath(FileName, 40)
         If FileName.Trim = "" Then
