@@ -126,6 +126,8 @@ Partial Public Class DLL_Test
         Next
         Try                                     ' in INTEGER umwandeln
             I = Convert.ToInt32(TxtEEPDByte.Text, 10)
+        Catch ex As OverflowException           ' too many digits: out of range as well
+            I = -1
         Catch
             I = 0
         End Try
