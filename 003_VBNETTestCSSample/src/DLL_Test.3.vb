@@ -1,6 +1,6 @@
 Option Strict On
 Option Explicit On
-Imports AN21XX_NET.USB
+Imports USB
 
 Partial Public Class DLL_Test
 	Inherits System.Windows.Forms.Form
