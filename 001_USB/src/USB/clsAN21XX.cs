@@ -225,7 +225,7 @@ namespace USB
 
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -241,7 +241,7 @@ namespace USB
                 DriverName = DrvName;
             else if (DriverName != DrvName)
             {
-                m_IError |= 0x4;
+                m_IError |= IError.Err_DriverName;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -251,7 +251,7 @@ namespace USB
 
             if (Device[DevNum].DeviceHandle == InvalideDeviceHandle)
             {
-                m_IError |= 0x1;
+                m_IError |= IError.Err_DeviceHandle;
                 SetDeviceDisabled(DevNum);
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
@@ -265,7 +265,7 @@ namespace USB
                 // refused with the same code as a failed driver open.
                 if ((usbDD.idProduct == 0x8613) || (usbDD.idProduct == 0x2235))
                 {
-                    m_IError |= 0x1;
+                    m_IError |= IError.Err_DeviceHandle;
                     SetDeviceDisabled(DevNum);
                     DeviceError(DevNum, m_IError);
                     Timer1.Enabled = true;
@@ -353,7 +353,7 @@ namespace USB
 
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 MC_Mode = 0;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
@@ -388,7 +388,7 @@ namespace USB
             // the caller (for example SetDeviceEnabled) keeps its bits.
             if (DevNum > 0x1f)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -446,7 +446,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -454,7 +454,7 @@ namespace USB
 
             if (Device[DevNum].Enabled == false)
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -478,7 +478,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -486,7 +486,7 @@ namespace USB
 
             if (Device[DevNum].Enabled == false)
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -496,7 +496,7 @@ namespace USB
             // set.
             if (Device[DevNum].MethodesFree.Common_Free == false)
             {
-                m_IError |= 0x200;
+                m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -518,7 +518,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -526,7 +526,7 @@ namespace USB
 
             if (Device[DevNum].Enabled == false)
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -534,7 +534,7 @@ namespace USB
 
             if (Device[DevNum].MethodesFree.Common_Free == false)
             {
-                m_IError |= 0x200;
+                m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -556,7 +556,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -564,7 +564,7 @@ namespace USB
 
             if (Device[DevNum].Enabled == false)
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -572,7 +572,7 @@ namespace USB
 
             if (Device[DevNum].MethodesFree.Common_Free == false)
             {
-                m_IError |= 0x200;
+                m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -601,7 +601,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return 0;
@@ -609,7 +609,7 @@ namespace USB
 
             if (Device[DevNum].Enabled == false)
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return 0;
@@ -617,7 +617,7 @@ namespace USB
 
             if (Device[DevNum].MethodesFree.Common_Free == false)
             {
-                m_IError |= 0x200;
+                m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return 0;
@@ -627,7 +627,7 @@ namespace USB
             // against this range.
             if ((RamAddr < 0) || (RamAddr > 65535))
             {
-                m_IError |= 0x400;
+                m_IError |= IError.Err_Pointer;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return 0;
@@ -637,7 +637,7 @@ namespace USB
 
             // Only bit 0x10 (driver I/O failure) disables the device. Other bits that the driver
             // sets remain in I_Error without an exception.
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 SetDeviceDisabled(DevNum);
                 DeviceError(DevNum, m_IError);
@@ -664,7 +664,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -672,7 +672,7 @@ namespace USB
 
             if (Device[DevNum].Enabled == false)
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -680,7 +680,7 @@ namespace USB
 
             if (Device[DevNum].MethodesFree.Common_Free == false)
             {
-                m_IError |= 0x200;
+                m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -688,7 +688,7 @@ namespace USB
 
             if ((RamAddr < 0) || (RamAddr > 65535))
             {
-                m_IError |= 0x400;
+                m_IError |= IError.Err_Pointer;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -701,7 +701,7 @@ namespace USB
             // instead.
             if ((Cnt < 2) || (Cnt > 1024))
             {
-                m_IError |= 0x100;
+                m_IError |= IError.Err_Array;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -709,7 +709,7 @@ namespace USB
 
             EZUSB.iRAM_Read(Device[DevNum].DeviceHandle, RamAddr, ref bArray, 0, Cnt, ref m_IError);
 
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 SetDeviceDisabled(DevNum);
                 DeviceError(DevNum, m_IError);
@@ -733,7 +733,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -741,7 +741,7 @@ namespace USB
 
             if (Device[DevNum].Enabled == false)
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -749,7 +749,7 @@ namespace USB
 
             if (Device[DevNum].MethodesFree.Common_Free == false)
             {
-                m_IError |= 0x200;
+                m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -757,13 +757,13 @@ namespace USB
 
             if ((RamAddr < 0) || (RamAddr > 65535))
             {
-                m_IError |= 0x400;
+                m_IError |= IError.Err_Pointer;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
             }
             EZUSB.iRAM_Write(Device[DevNum].DeviceHandle, RamAddr, Data, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 DeviceError(DevNum, m_IError);
                 SetDeviceDisabled(DevNum);
@@ -787,7 +787,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -795,7 +795,7 @@ namespace USB
 
             if (Device[DevNum].Enabled == false)
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -803,7 +803,7 @@ namespace USB
 
             if (Device[DevNum].MethodesFree.Common_Free == false)
             {
-                m_IError |= 0x200;
+                m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -811,7 +811,7 @@ namespace USB
 
             if ((RamAddr < 0) || (RamAddr > 65535))
             {
-                m_IError |= 0x400;
+                m_IError |= IError.Err_Pointer;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -821,14 +821,14 @@ namespace USB
             // The write array may be up to 8192 bytes, the same as the 0x2000 firmware image size.
             if ((Cnt < 2) || (Cnt > 8192))
             {
-                m_IError |= 0x100;
+                m_IError |= IError.Err_Array;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
             }
 
             EZUSB.iRAM_Write(Device[DevNum].DeviceHandle, RamAddr, bArray, 0, Cnt, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 SetDeviceDisabled(DevNum);
                 DeviceError(DevNum, m_IError);
@@ -852,7 +852,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return 0;
@@ -860,7 +860,7 @@ namespace USB
 
             if (Device[DevNum].Enabled == false)
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return 0;
@@ -868,13 +868,13 @@ namespace USB
 
             if (Device[DevNum].MethodesFree.Common_Free == false)
             {
-                m_IError |= 0x200;
+                m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return 0;
             }
             EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, PipeNum, ref Data, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 SetDeviceDisabled(DevNum);
                 DeviceError(DevNum, m_IError);
@@ -901,7 +901,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -909,7 +909,7 @@ namespace USB
 
             if (Device[DevNum].Enabled == false)
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -917,7 +917,7 @@ namespace USB
 
             if (Device[DevNum].MethodesFree.Common_Free == false)
             {
-                m_IError |= 0x200;
+                m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -928,14 +928,14 @@ namespace USB
             // no chunking is done here.
             if ((Cnt < 2) || (Cnt > 65535))
             {
-                m_IError |= 0x100;
+                m_IError |= IError.Err_Array;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
             }
 
             EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, PipeNum, ref bArray, 0, Cnt, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 DeviceError(DevNum, m_IError);
                 SetDeviceDisabled(DevNum);
@@ -958,7 +958,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -966,7 +966,7 @@ namespace USB
 
             if (Device[DevNum].Enabled == false)
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -974,14 +974,14 @@ namespace USB
 
             if (Device[DevNum].MethodesFree.Common_Free == false)
             {
-                m_IError |= 0x200;
+                m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
             }
 
             EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, PipeNum, Data, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 DeviceError(DevNum, m_IError);
                 SetDeviceDisabled(DevNum);
@@ -1005,7 +1005,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1013,7 +1013,7 @@ namespace USB
 
             if (Device[DevNum].Enabled == false)
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1021,7 +1021,7 @@ namespace USB
 
             if (Device[DevNum].MethodesFree.Common_Free == false)
             {
-                m_IError |= 0x200;
+                m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1030,13 +1030,13 @@ namespace USB
             Cnt = bArray.GetUpperBound(0) + 1;
             if ((Cnt < 2) || (Cnt > 65535))
             {
-                m_IError |= 0x100;
+                m_IError |= IError.Err_Array;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
             }
             EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, PipeNum, bArray, 0, Cnt, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 DeviceError(DevNum, m_IError);
                 SetDeviceDisabled(DevNum);
@@ -1059,7 +1059,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1067,7 +1067,7 @@ namespace USB
 
             if (Device[DevNum].Enabled == false)
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1075,7 +1075,7 @@ namespace USB
 
             if (Device[DevNum].MethodesFree.Common_Free == false)
             {
-                m_IError |= 0x200;
+                m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1086,7 +1086,7 @@ namespace USB
             BinFile = BinFile.Trim();
             if (BinFile.Length == 0)
             {
-                m_IError |= 0x800;
+                m_IError |= IError.Err_DownLoadFile;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1108,7 +1108,7 @@ namespace USB
                 // address 0. The rest of device RAM is left unchanged.
                 if (0x2000 < Cnt)
                 {
-                    m_IError |= 0x100;
+                    m_IError |= IError.Err_Array;
                     Timer1.Enabled = true;
                     DeviceError(DevNum, m_IError);
                     return;
@@ -1116,7 +1116,7 @@ namespace USB
             }
             catch
             {
-                m_IError |= 0x800;
+                m_IError |= IError.Err_DownLoadFile;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1125,7 +1125,7 @@ namespace USB
             EZUSB.iProgReset(Device[DevNum].DeviceHandle, ref m_IError);
             EZUSB.iRAM_Write(Device[DevNum].DeviceHandle, 0, Buffer, 0, Cnt, ref m_IError);
             EZUSB.iProgStart(Device[DevNum].DeviceHandle, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 DeviceError(DevNum, m_IError);
                 SetDeviceDisabled(DevNum);
@@ -1148,7 +1148,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1156,7 +1156,7 @@ namespace USB
 
             if (Device[DevNum].Enabled == false)
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1164,7 +1164,7 @@ namespace USB
 
             if (Device[DevNum].MethodesFree.Common_Free == false)
             {
-                m_IError |= 0x200;
+                m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1173,7 +1173,7 @@ namespace USB
             HexFile = HexFile.Trim();
             if (HexFile.Length == 0)
             {
-                m_IError |= 0x800;
+                m_IError |= IError.Err_DownLoadFile;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1197,7 +1197,7 @@ namespace USB
                     // is rejected.
                     if ((Addr + ByteCount) > 0x2000)
                     {
-                        m_IError |= 0x100;
+                        m_IError |= IError.Err_Array;
                         objReader.Close();
                         DeviceError(DevNum, m_IError);
                         Timer1.Enabled = true;
@@ -1221,7 +1221,7 @@ namespace USB
                 // A line that fails to parse leaves the reader open, so it is closed here.
                 if (objReader != null)
                     objReader.Close();
-                m_IError |= 0x800;
+                m_IError |= IError.Err_DownLoadFile;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1231,7 +1231,7 @@ namespace USB
             EZUSB.iProgReset(Device[DevNum].DeviceHandle, ref m_IError);
             EZUSB.iRAM_Write(Device[DevNum].DeviceHandle, 0, Buffer, 0, 0x2000, ref m_IError);
             EZUSB.iProgStart(Device[DevNum].DeviceHandle, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 DeviceError(DevNum, m_IError);
                 SetDeviceDisabled(DevNum);
@@ -1256,7 +1256,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1264,7 +1264,7 @@ namespace USB
 
             if ((Device[DevNum].Enabled == false))
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1281,7 +1281,7 @@ namespace USB
                 case 5:
                     break;
                 default:
-                    m_IError |= 0x200;
+                    m_IError |= IError.Err_McMode;
                     DeviceError(DevNum, m_IError);
                     Timer1.Enabled = true;
                     return;
@@ -1294,7 +1294,7 @@ namespace USB
             Buffer[2] = Addr;
             Buffer[3] = Data;
             EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 4, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 DeviceError(DevNum, m_IError);
                 SetDeviceDisabled(DevNum);
@@ -1315,7 +1315,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1323,7 +1323,7 @@ namespace USB
 
             if ((Device[DevNum].Enabled == false))
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1336,7 +1336,7 @@ namespace USB
                 case 4:
                     break;
                 default:
-                    m_IError |= 0x200;
+                    m_IError |= IError.Err_McMode;
                     DeviceError(DevNum, m_IError);
                     Timer1.Enabled = true;
                     return;
@@ -1349,7 +1349,7 @@ namespace USB
             Buffer[2] = 0;
             Buffer[3] = Data;
             EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 4, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 DeviceError(DevNum, m_IError);
                 SetDeviceDisabled(DevNum);
@@ -1373,7 +1373,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1381,7 +1381,7 @@ namespace USB
 
             if ((Device[DevNum].Enabled == false))
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1390,7 +1390,7 @@ namespace USB
             Cnt = bArray.GetUpperBound(0) + 1;
             if ((Cnt < 2) || (Cnt > 16777215))
             {
-                m_IError |= 0x100;
+                m_IError |= IError.Err_Array;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1405,7 +1405,7 @@ namespace USB
                 case 5:
                     break;
                 default:
-                    m_IError |= 0x200;
+                    m_IError |= IError.Err_McMode;
                     DeviceError(DevNum, m_IError);
                     Timer1.Enabled = true;
                     return;
@@ -1420,7 +1420,7 @@ namespace USB
             Buffer[6] = 0;
             // If the header already fails, the data is not sent.
             EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 7, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 SetDeviceDisabled(DevNum);
                 DeviceError(DevNum, m_IError);
@@ -1445,7 +1445,7 @@ namespace USB
 
             // Only errors from the last chunk are checked here, because m_IError is shared and
             // accumulates across all chunk writes.
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 DeviceError(DevNum, m_IError);
                 SetDeviceDisabled(DevNum);
@@ -1469,7 +1469,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1477,7 +1477,7 @@ namespace USB
 
             if ((Device[DevNum].Enabled == false))
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1485,7 +1485,7 @@ namespace USB
 
             if (Device[DevNum].MC_Mode != 1)
             {
-                m_IError |= 0x200;
+                m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1494,7 +1494,7 @@ namespace USB
             Cnt = bArray.GetUpperBound(0) + 1;
             if ((Cnt < 2) || (Cnt > 16777215))
             {
-                m_IError |= 0x100;
+                m_IError |= IError.Err_Array;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1506,7 +1506,7 @@ namespace USB
             SplitByteCount(3, Cnt, ref Buffer);
             Buffer[6] = 255;
             EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 7, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 SetDeviceDisabled(DevNum);
                 DeviceError(DevNum, m_IError);
@@ -1523,7 +1523,7 @@ namespace USB
             }
             if (Cnt > 0)
                 EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 4, bArray, PStart, Cnt, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 DeviceError(DevNum, m_IError);
                 SetDeviceDisabled(DevNum);
@@ -1546,7 +1546,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1554,7 +1554,7 @@ namespace USB
 
             if ((Device[DevNum].Enabled == false))
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1563,7 +1563,7 @@ namespace USB
             Cnt = bArray.GetUpperBound(0) + 1;
             if ((Cnt < 2) || (Cnt > 16777215))
             {
-                m_IError |= 0x100;
+                m_IError |= IError.Err_Array;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1577,12 +1577,12 @@ namespace USB
                     break;
                 // Mode 3 is listed separately but gets the same rejection as the default case.
                 case 3:
-                    m_IError |= 0x200;
+                    m_IError |= IError.Err_McMode;
                     DeviceError(DevNum, m_IError);
                     Timer1.Enabled = true;
                     return;
                 default:
-                    m_IError |= 0x200;
+                    m_IError |= IError.Err_McMode;
                     DeviceError(DevNum, m_IError);
                     Timer1.Enabled = true;
                     return;
@@ -1594,7 +1594,7 @@ namespace USB
             Buffer[1] = WriteBlock;
             SplitByteCount(3, Cnt, ref Buffer);
             EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 6, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 SetDeviceDisabled(DevNum);
                 DeviceError(DevNum, m_IError);
@@ -1612,7 +1612,7 @@ namespace USB
             if (Cnt > 0)
                 EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 4, bArray, PStart, Cnt, ref m_IError);
 
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 DeviceError(DevNum, m_IError);
                 SetDeviceDisabled(DevNum);
@@ -1635,7 +1635,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return 0;
@@ -1643,7 +1643,7 @@ namespace USB
 
             if ((Device[DevNum].Enabled == false))
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return 0;
@@ -1658,7 +1658,7 @@ namespace USB
                 case 5:
                     break;
                 default:
-                    m_IError |= 0x200;
+                    m_IError |= IError.Err_McMode;
                     DeviceError(DevNum, m_IError);
                     Timer1.Enabled = true;
                     return 0;
@@ -1673,7 +1673,7 @@ namespace USB
             // The reply byte overwrites Buffer[0], which is then returned. After a driver failure
             // it still returns whatever is left in that byte.
             EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 3, ref Buffer[0], ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 DeviceError(DevNum, m_IError);
                 SetDeviceDisabled(DevNum);
@@ -1697,7 +1697,7 @@ namespace USB
 
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return 0;
@@ -1705,7 +1705,7 @@ namespace USB
 
             if ((Device[DevNum].Enabled == false))
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return 0;
@@ -1718,12 +1718,12 @@ namespace USB
                 case 4:
                     break;
                 case 3:
-                    m_IError |= 0x200;
+                    m_IError |= IError.Err_McMode;
                     DeviceError(DevNum, m_IError);
                     Timer1.Enabled = true;
                     return 0;
                 default:
-                    m_IError |= 0x200;
+                    m_IError |= IError.Err_McMode;
                     DeviceError(DevNum, m_IError);
                     Timer1.Enabled = true;
                     return 0;
@@ -1733,7 +1733,7 @@ namespace USB
             Buffer[1] = ReadByte;
             EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 4, ref m_IError);
             EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 3, ref Buffer[0], ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 DeviceError(DevNum, m_IError);
                 SetDeviceDisabled(DevNum);
@@ -1759,7 +1759,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1767,7 +1767,7 @@ namespace USB
 
             if ((Device[DevNum].Enabled == false))
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1776,7 +1776,7 @@ namespace USB
             Cnt = bArray.GetUpperBound(0) + 1;
             if ((Cnt < 2) || (Cnt > 16777215))
             {
-                m_IError |= 0x100;
+                m_IError |= IError.Err_Array;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1791,7 +1791,7 @@ namespace USB
                 case 5:
                     break;
                 default:
-                    m_IError |= 0x200;
+                    m_IError |= IError.Err_McMode;
                     DeviceError(DevNum, m_IError);
                     Timer1.Enabled = true;
                     return;
@@ -1803,7 +1803,7 @@ namespace USB
             SplitByteCount(3, Cnt, ref Buffer);
             Buffer[6] = 0;
             EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 7, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 SetDeviceDisabled(DevNum);
                 DeviceError(DevNum, m_IError);
@@ -1820,7 +1820,7 @@ namespace USB
             if (Cnt > 0)
                 EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 3, ref bArray, PStart, Cnt, ref m_IError);
 
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 SetDeviceDisabled(DevNum);
                 DeviceError(DevNum, m_IError);
@@ -1845,7 +1845,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1853,7 +1853,7 @@ namespace USB
 
             if ((Device[DevNum].Enabled == false))
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1861,7 +1861,7 @@ namespace USB
 
             if (Device[DevNum].MC_Mode != 1)
             {
-                m_IError |= 0x200;
+                m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1870,7 +1870,7 @@ namespace USB
             Cnt = bArray.GetUpperBound(0) + 1;
             if ((Cnt < 2) || (Cnt > 16777215))
             {
-                m_IError |= 0x100;
+                m_IError |= IError.Err_Array;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1882,7 +1882,7 @@ namespace USB
             SplitByteCount(3, Cnt, ref Buffer);
             Buffer[6] = 255;
             EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 7, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 SetDeviceDisabled(DevNum);
                 DeviceError(DevNum, m_IError);
@@ -1900,7 +1900,7 @@ namespace USB
             if (Cnt > 0)
                 EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 3, ref bArray, PStart, Cnt, ref m_IError);
 
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 SetDeviceDisabled(DevNum);
                 DeviceError(DevNum, m_IError);
@@ -1923,7 +1923,7 @@ namespace USB
 
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1931,7 +1931,7 @@ namespace USB
 
             if ((Device[DevNum].Enabled == false))
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1940,7 +1940,7 @@ namespace USB
             Cnt = bArray.GetUpperBound(0) + 1;
             if ((Cnt < 2) || (Cnt > 16777215))
             {
-                m_IError |= 0x100;
+                m_IError |= IError.Err_Array;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -1953,12 +1953,12 @@ namespace USB
                 case 4:
                     break;
                 case 3:
-                    m_IError |= 0x200;
+                    m_IError |= IError.Err_McMode;
                     DeviceError(DevNum, m_IError);
                     Timer1.Enabled = true;
                     return;
                 default:
-                    m_IError |= 0x200;
+                    m_IError |= IError.Err_McMode;
                     DeviceError(DevNum, m_IError);
                     Timer1.Enabled = true;
                     return;
@@ -1968,7 +1968,7 @@ namespace USB
             Buffer[1] = ReadBlock;
             SplitByteCount(3, Cnt, ref Buffer);
             EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 6, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 SetDeviceDisabled(DevNum);
                 DeviceError(DevNum, m_IError);
@@ -1986,7 +1986,7 @@ namespace USB
             if (Cnt > 0)
                 EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 3, ref bArray, PStart, Cnt, ref m_IError);
 
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 DeviceError(DevNum, m_IError);
                 SetDeviceDisabled(DevNum);
@@ -2007,7 +2007,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2015,7 +2015,7 @@ namespace USB
 
             if ((Device[DevNum].Enabled == false))
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2023,7 +2023,7 @@ namespace USB
 
             if (Device[DevNum].MC_Mode == 0)
             {
-                m_IError |= 0x200;
+                m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2032,7 +2032,7 @@ namespace USB
             // The clock delay is a 3-bit value, 0..7. Larger values are rejected with 0x4000.
             if (Delay > 7)
             {
-                m_IError |= 0x4000;
+                m_IError |= IError.Err_ClockDelay;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2042,7 +2042,7 @@ namespace USB
             Buffer[1] = SetCLKStretching;
             Buffer[2] = Delay;
             EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 3, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 DeviceError(DevNum, m_IError);
                 SetDeviceDisabled(DevNum);
@@ -2064,7 +2064,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return 0;
@@ -2072,7 +2072,7 @@ namespace USB
 
             if (Device[DevNum].Enabled == false)
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return 0;
@@ -2080,7 +2080,7 @@ namespace USB
 
             if (Device[DevNum].MethodesFree.I2C_Free == false)
             {
-                m_IError |= 0x200;
+                m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return 0;
@@ -2096,7 +2096,7 @@ namespace USB
             // The reply on pipe 1 carries the data byte in [0] and a status byte in [1].
             EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 1, ref Buffer, 0, 2, ref m_IError);
 
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 SetDeviceDisabled(DevNum);
                 DeviceError(DevNum, m_IError);
@@ -2107,13 +2107,13 @@ namespace USB
             // acknowledged (0x20), 0x01 sets data not acknowledged (0x40). These bits are only
             // stored in I_Error; DeviceError is not called for them here.
             if ((Buffer[1] & 0x40) == 0x40)
-                m_IError |= 0x80;
+                m_IError |= IError.Err_I2CBus;
 
             if ((Buffer[1] & 0x02) == 0x02)
-                m_IError |= 0x20;
+                m_IError |= IError.Err_AI2CNotAck;
 
             if ((Buffer[1] & 0x01) == 0x01)
-                m_IError |= 0x40;
+                m_IError |= IError.Err_DI2CNotAck;
 
             Timer1.Enabled = true;
             return Buffer[0];
@@ -2135,7 +2135,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2143,7 +2143,7 @@ namespace USB
 
             if (Device[DevNum].Enabled == false)
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2151,7 +2151,7 @@ namespace USB
 
             if (Device[DevNum].MethodesFree.I2C_Free == false)
             {
-                m_IError |= 0x200;
+                m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2162,7 +2162,7 @@ namespace USB
             // in one transfer without chunking.
             if ((Cnt > 65535) || (Cnt < 2))
             {
-                m_IError |= 0x100;
+                m_IError |= IError.Err_Array;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2177,7 +2177,7 @@ namespace USB
             // after the data, or it would remain in the pipe for the next call.
             EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 3, ref bArray, 0, Cnt, ref m_IError);
             EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 1, ref Buffer, 0, 2, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 SetDeviceDisabled(DevNum);
                 DeviceError(DevNum, m_IError);
@@ -2186,13 +2186,13 @@ namespace USB
             }
 
             if ((Buffer[1] & 0x40) == 0x40)
-                m_IError |= 0x80;
+                m_IError |= IError.Err_I2CBus;
 
             if ((Buffer[1] & 0x02) == 0x02)
-                m_IError |= 0x20;
+                m_IError |= IError.Err_AI2CNotAck;
 
             if ((Buffer[1] & 0x01) == 0x01)
-                m_IError |= 0x40;
+                m_IError |= IError.Err_DI2CNotAck;
 
             Timer1.Enabled = true;
         }
@@ -2211,7 +2211,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2219,7 +2219,7 @@ namespace USB
 
             if (Device[DevNum].Enabled == false)
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2227,7 +2227,7 @@ namespace USB
 
             if (Device[DevNum].MethodesFree.I2C_Free == false)
             {
-                m_IError |= 0x200;
+                m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2240,7 +2240,7 @@ namespace USB
 
             EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 4, ref m_IError);
             EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 1, ref Buffer, 0, 2, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 SetDeviceDisabled(DevNum);
                 DeviceError(DevNum, m_IError);
@@ -2249,13 +2249,13 @@ namespace USB
             }
 
             if ((Buffer[1] & 0x40) == 0x40)
-                m_IError |= 0x80;
+                m_IError |= IError.Err_I2CBus;
 
             if ((Buffer[1] & 0x02) == 0x02)
-                m_IError |= 0x20;
+                m_IError |= IError.Err_AI2CNotAck;
 
             if ((Buffer[1] & 0x01) == 0x01)
-                m_IError |= 0x40;
+                m_IError |= IError.Err_DI2CNotAck;
 
             Timer1.Enabled = true;
         }
@@ -2276,7 +2276,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2284,7 +2284,7 @@ namespace USB
 
             if (Device[DevNum].Enabled == false)
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2292,7 +2292,7 @@ namespace USB
 
             if (Device[DevNum].MethodesFree.I2C_Free == false)
             {
-                m_IError |= 0x200;
+                m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2301,7 +2301,7 @@ namespace USB
             Cnt = bArray.GetUpperBound(0) + 1;
             if ((Cnt > 65535) || (Cnt < 2))
             {
-                m_IError |= 0x100;
+                m_IError |= IError.Err_Array;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2315,7 +2315,7 @@ namespace USB
             EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 6, ref m_IError);
             EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 4, bArray, 0, Cnt, ref m_IError);
             EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 1, ref Buffer, 0, 2, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 SetDeviceDisabled(DevNum);
                 DeviceError(DevNum, m_IError);
@@ -2324,13 +2324,13 @@ namespace USB
             }
 
             if ((Buffer[1] & 0x40) == 0x40)
-                m_IError |= 0x80;
+                m_IError |= IError.Err_I2CBus;
 
             if ((Buffer[1] & 0x02) == 0x02)
-                m_IError |= 0x20;
+                m_IError |= IError.Err_AI2CNotAck;
 
             if ((Buffer[1] & 0x01) == 0x01)
-                m_IError |= 0x40;
+                m_IError |= IError.Err_DI2CNotAck;
             // In this overload, acknowledge and bus errors also go to DeviceError. With
             // ThrowException set they throw, and the combined value finds no matching message.
             if (m_IError != 0)
@@ -2356,7 +2356,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return 0;
@@ -2364,7 +2364,7 @@ namespace USB
 
             if (Device[DevNum].Enabled == false)
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return 0;
@@ -2372,7 +2372,7 @@ namespace USB
 
             if (Device[DevNum].MethodesFree.I2C_Free == false)
             {
-                m_IError |= 0x200;
+                m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return 0;
@@ -2380,7 +2380,7 @@ namespace USB
 
             if (EEPROM > 9)
             {
-                m_IError |= 0x2000;
+                m_IError |= IError.Err_EEPType;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return 0;
@@ -2393,7 +2393,7 @@ namespace USB
             // for type 4.
             if ((EEPPointer < 0) || (EEPPointer > (EEPSize - 1)))
             {
-                m_IError |= 0x400;
+                m_IError |= IError.Err_Pointer;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return 0;
@@ -2402,7 +2402,7 @@ namespace USB
             Byte EEPAddr = SetEEP_CrtlArray(false, EEPROM, SlaveAddr, EEPPointer, 1, ref Buffer);
             EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 5, ref m_IError);
             EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 1, ref Buffer, 0, 2, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 SetDeviceDisabled(DevNum);
                 DeviceError(DevNum, m_IError);
@@ -2411,13 +2411,13 @@ namespace USB
             }
 
             if ((Buffer[1] & 0x40) == 0x40)
-                m_IError |= 0x80;
+                m_IError |= IError.Err_I2CBus;
 
             if ((Buffer[1] & 0x02) == 0x02)
-                m_IError |= 0x20;
+                m_IError |= IError.Err_AI2CNotAck;
 
             if ((Buffer[1] & 0x01) == 0x01)
-                m_IError |= 0x40;
+                m_IError |= IError.Err_DI2CNotAck;
 
             if (m_IError != 0)
                 DeviceError(DevNum, m_IError);
@@ -2445,7 +2445,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2453,7 +2453,7 @@ namespace USB
 
             if (Device[DevNum].Enabled == false)
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2461,7 +2461,7 @@ namespace USB
 
             if (Device[DevNum].MethodesFree.I2C_Free == false)
             {
-                m_IError |= 0x200;
+                m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2469,7 +2469,7 @@ namespace USB
 
             if (EEPROM > 9)
             {
-                m_IError |= 0x2000;
+                m_IError |= IError.Err_EEPType;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2478,7 +2478,7 @@ namespace USB
             GetEEP_Sizes(EEPROM, false, ref EEPSize, ref PageSize);
             if ((EEPPointer < 0) || (EEPPointer > (EEPSize - 1)))
             {
-                m_IError |= 0x400;
+                m_IError |= IError.Err_Pointer;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2489,7 +2489,7 @@ namespace USB
             // 10 bytes gives 260 and is rejected with 0x100.
             if (((EEPPointer + ByteCnt) > EEPSize) || (ByteCnt < 2))
             {
-                m_IError |= 0x100;
+                m_IError |= IError.Err_Array;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2509,7 +2509,7 @@ namespace USB
                 EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 7, ref m_IError);
                 EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 3, ref bArray, 0, ByteCnt, ref m_IError);
                 EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 1, ref Buffer, 0, 2, ref m_IError);
-                if ((m_IError & 0x10) == 0x10)
+                if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
                 {
                     SetDeviceDisabled(DevNum);
                     DeviceError(DevNum, m_IError);
@@ -2518,13 +2518,13 @@ namespace USB
                 }
 
                 if ((Buffer[1] & 0x40) == 0x40)
-                    m_IError |= 0x80;
+                    m_IError |= IError.Err_I2CBus;
 
                 if ((Buffer[1] & 0x02) == 0x02)
-                    m_IError |= 0x20;
+                    m_IError |= IError.Err_AI2CNotAck;
 
                 if ((Buffer[1] & 0x01) == 0x01)
-                    m_IError |= 0x40;
+                    m_IError |= IError.Err_DI2CNotAck;
             }
             else
             {
@@ -2550,7 +2550,7 @@ namespace USB
                         Byte EEPAddr = SetEEP_CrtlArray(false, EEPROM, SlaveAddr, Adr, 1, ref Buffer);
                         EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 5, ref m_IError);
                         EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 1, ref Buffer, 0, 2, ref m_IError);
-                        if ((m_IError & 0x10) == 0x10)
+                        if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
                         {
                             SetDeviceDisabled(DevNum);
                             DeviceError(DevNum, m_IError);
@@ -2560,13 +2560,13 @@ namespace USB
                         bArray[BOffset] = Buffer[0];
 
                         if ((Buffer[1] & 0x40) == 0x40)
-                            m_IError |= 0x80;
+                            m_IError |= IError.Err_I2CBus;
 
                         if ((Buffer[1] & 0x02) == 0x02)
-                            m_IError |= 0x20;
+                            m_IError |= IError.Err_AI2CNotAck;
 
                         if ((Buffer[1] & 0x01) == 0x01)
-                            m_IError |= 0x40;
+                            m_IError |= IError.Err_DI2CNotAck;
 
                         if (m_IError != 0)
                             break;
@@ -2577,7 +2577,7 @@ namespace USB
                         EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 5, ref m_IError);
                         EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 3, ref bArray, BOffset, BCount, ref m_IError);
                         EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 1, ref Buffer, 0, 2, ref m_IError);
-                        if ((m_IError & 0x10) == 0x10)
+                        if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
                         {
                             SetDeviceDisabled(DevNum);
                             DeviceError(DevNum, m_IError);
@@ -2586,13 +2586,13 @@ namespace USB
                         }
 
                         if ((Buffer[1] & 0x40) == 0x40)
-                            m_IError |= 0x80;
+                            m_IError |= IError.Err_I2CBus;
 
                         if ((Buffer[1] & 0x02) == 0x02)
-                            m_IError |= 0x20;
+                            m_IError |= IError.Err_AI2CNotAck;
 
                         if ((Buffer[1] & 0x01) == 0x01)
-                            m_IError |= 0x40;
+                            m_IError |= IError.Err_DI2CNotAck;
 
                         if (m_IError != 0)
                             break;
@@ -2629,7 +2629,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2637,7 +2637,7 @@ namespace USB
 
             if (Device[DevNum].Enabled == false)
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2645,7 +2645,7 @@ namespace USB
 
             if (Device[DevNum].MethodesFree.I2C_Free == false)
             {
-                m_IError |= 0x200;
+                m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2653,7 +2653,7 @@ namespace USB
 
             if (EEPROM > 9)
             {
-                m_IError |= 0x2000;
+                m_IError |= IError.Err_EEPType;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2663,7 +2663,7 @@ namespace USB
             GetEEP_Sizes(EEPROM, true, ref EEPSize, ref PageSize);
             if ((EEPPointer < 0) || (EEPPointer > (EEPSize - 1)))
             {
-                m_IError |= 0x400;
+                m_IError |= IError.Err_Pointer;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2677,17 +2677,17 @@ namespace USB
             EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 1, ref Buffer, 0, 2, ref m_IError);
             // Unlike the other methods, a driver failure here does not return early, so the status
             // bits below come from whatever the buffer holds.
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
                 SetDeviceDisabled(DevNum);
 
             if ((Buffer[1] & 0x40) == 0x40)
-                m_IError |= 0x80;
+                m_IError |= IError.Err_I2CBus;
 
             if ((Buffer[1] & 0x02) == 0x02)
-                m_IError |= 0x20;
+                m_IError |= IError.Err_AI2CNotAck;
 
             if ((Buffer[1] & 0x01) == 0x01)
-                m_IError |= 0x40;
+                m_IError |= IError.Err_DI2CNotAck;
 
             if (m_IError != 0)
                 DeviceError(DevNum, m_IError);
@@ -2714,7 +2714,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2722,7 +2722,7 @@ namespace USB
 
             if (Device[DevNum].Enabled == false)
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2730,7 +2730,7 @@ namespace USB
 
             if (Device[DevNum].MethodesFree.I2C_Free == false)
             {
-                m_IError |= 0x200;
+                m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2738,7 +2738,7 @@ namespace USB
 
             if (EEPROM > 9)
             {
-                m_IError |= 0x2000;
+                m_IError |= IError.Err_EEPType;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2747,7 +2747,7 @@ namespace USB
             GetEEP_Sizes(EEPROM, true, ref EEPSize, ref PageSize);
             if ((EEPPointer < 0) || (EEPPointer > (EEPSize - 1)))
             {
-                m_IError |= 0x400;
+                m_IError |= IError.Err_Pointer;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2756,7 +2756,7 @@ namespace USB
             ByteCnt = bArray.GetUpperBound(0) + 1;
             if (((EEPPointer + ByteCnt) > EEPSize) || (ByteCnt < 2))
             {
-                m_IError |= 0x100;
+                m_IError |= IError.Err_Array;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2777,7 +2777,7 @@ namespace USB
                     Buffer[EEPAddr] = bArray[i];
                     EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 6, ref m_IError);
                     EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 1, ref Buffer, 0, 2, ref m_IError);
-                    if ((m_IError & 0x10) == 0x10)
+                    if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
                     {
                         SetDeviceDisabled(DevNum);
                         DeviceError(DevNum, m_IError);
@@ -2786,13 +2786,13 @@ namespace USB
                     }
 
                     if ((Buffer[1] & 0x40) == 0x40)
-                        m_IError |= 0x80;
+                        m_IError |= IError.Err_I2CBus;
 
                     if ((Buffer[1] & 0x02) == 0x02)
-                        m_IError |= 0x20;
+                        m_IError |= IError.Err_AI2CNotAck;
 
                     if ((Buffer[1] & 0x01) == 0x01)
-                        m_IError |= 0x40;
+                        m_IError |= IError.Err_DI2CNotAck;
 
                     if (m_IError != 0)
                         break;
@@ -2821,7 +2821,7 @@ namespace USB
                         // the per-byte loop above.
                         EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 7, ref m_IError);
                         EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 1, ref Buffer, 0, 2, ref m_IError);
-                        if ((m_IError & 0x10) == 0x10)
+                        if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
                         {
                             SetDeviceDisabled(DevNum);
                             DeviceError(DevNum, m_IError);
@@ -2829,13 +2829,13 @@ namespace USB
                             return;
                         }
                         if ((Buffer[1] & 0x40) == 0x40)
-                            m_IError |= 0x80;
+                            m_IError |= IError.Err_I2CBus;
 
                         if ((Buffer[1] & 0x02) == 0x02)
-                            m_IError |= 0x20;
+                            m_IError |= IError.Err_AI2CNotAck;
 
                         if ((Buffer[1] & 0x01) == 0x01)
-                            m_IError |= 0x40;
+                            m_IError |= IError.Err_DI2CNotAck;
 
                         if (m_IError != 0)
                             break;
@@ -2849,7 +2849,7 @@ namespace USB
                         // complete page.
                         EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 4, bArray, BOffset, BCount, ref m_IError);
                         EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 1, ref Buffer, 0, 2, ref m_IError);
-                        if ((m_IError & 0x10) == 0x10)
+                        if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
                         {
                             SetDeviceDisabled(DevNum);
                             DeviceError(DevNum, m_IError);
@@ -2858,13 +2858,13 @@ namespace USB
                         }
 
                         if ((Buffer[1] & 0x40) == 0x40)
-                            m_IError |= 0x80;
+                            m_IError |= IError.Err_I2CBus;
 
                         if ((Buffer[1] & 0x02) == 0x02)
-                            m_IError |= 0x20;
+                            m_IError |= IError.Err_AI2CNotAck;
 
                         if ((Buffer[1] & 0x01) == 0x01)
-                            m_IError |= 0x40;
+                            m_IError |= IError.Err_DI2CNotAck;
 
                         if (m_IError != 0)
                             break;
@@ -2894,7 +2894,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2902,7 +2902,7 @@ namespace USB
 
             if ((Device[DevNum].Enabled == false))
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -2915,7 +2915,7 @@ namespace USB
                 case 0:
                     if (Device[DevNum].MethodesFree.PortA_Free == false)
                     {
-                        m_IError |= 0x200;
+                        m_IError |= IError.Err_McMode;
                         DeviceError(DevNum, m_IError);
                         Timer1.Enabled = true;
                         return;
@@ -2924,7 +2924,7 @@ namespace USB
                 case 1:
                     if (Device[DevNum].MethodesFree.PortB_Free == false)
                     {
-                        m_IError |= 0x200;
+                        m_IError |= IError.Err_McMode;
                         DeviceError(DevNum, m_IError);
                         Timer1.Enabled = true;
                         return;
@@ -2933,7 +2933,7 @@ namespace USB
                 case 2:
                     if (Device[DevNum].MethodesFree.PortC_Free == false)
                     {
-                        m_IError |= 0x200;
+                        m_IError |= IError.Err_McMode;
                         DeviceError(DevNum, m_IError);
                         Timer1.Enabled = true;
                         return;
@@ -2971,7 +2971,7 @@ namespace USB
             Buffer[6] = Device[DevNum].ZRegs.ZRegOutB;
             Buffer[7] = Device[DevNum].ZRegs.ZRegOutC;
             EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 8, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 DeviceError(DevNum, m_IError);
                 SetDeviceDisabled(DevNum);
@@ -2993,7 +2993,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -3001,7 +3001,7 @@ namespace USB
 
             if ((Device[DevNum].Enabled == false))
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -3012,7 +3012,7 @@ namespace USB
                 case 0:
                     if (Device[DevNum].MethodesFree.PortA_Free == false)
                     {
-                        m_IError |= 0x200;
+                        m_IError |= IError.Err_McMode;
                         DeviceError(DevNum, m_IError);
                         Timer1.Enabled = true;
                         return;
@@ -3021,7 +3021,7 @@ namespace USB
                 case 1:
                     if (Device[DevNum].MethodesFree.PortB_Free == false)
                     {
-                        m_IError |= 0x200;
+                        m_IError |= IError.Err_McMode;
                         DeviceError(DevNum, m_IError);
                         Timer1.Enabled = true;
                         return;
@@ -3030,7 +3030,7 @@ namespace USB
                 case 2:
                     if (Device[DevNum].MethodesFree.PortC_Free == false)
                     {
-                        m_IError |= 0x200;
+                        m_IError |= IError.Err_McMode;
                         DeviceError(DevNum, m_IError);
                         Timer1.Enabled = true;
                         return;
@@ -3065,7 +3065,7 @@ namespace USB
             Buffer[6] = Device[DevNum].ZRegs.ZRegOutB;
             Buffer[7] = Device[DevNum].ZRegs.ZRegOutC;
             EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 8, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 DeviceError(DevNum, m_IError);
                 SetDeviceDisabled(DevNum);
@@ -3087,7 +3087,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return 0;
@@ -3095,7 +3095,7 @@ namespace USB
 
             if ((Device[DevNum].Enabled == false))
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return 0;
@@ -3106,7 +3106,7 @@ namespace USB
                 case 0:
                     if (Device[DevNum].MethodesFree.PortA_Free == false)
                     {
-                        m_IError |= 0x200;
+                        m_IError |= IError.Err_McMode;
                         DeviceError(DevNum, m_IError);
                         Timer1.Enabled = true;
                         return 0;
@@ -3115,7 +3115,7 @@ namespace USB
                 case 1:
                     if (Device[DevNum].MethodesFree.PortB_Free == false)
                     {
-                        m_IError |= 0x200;
+                        m_IError |= IError.Err_McMode;
                         DeviceError(DevNum, m_IError);
                         Timer1.Enabled = true;
                         return 0;
@@ -3124,7 +3124,7 @@ namespace USB
                 case 2:
                     if (Device[DevNum].MethodesFree.PortC_Free == false)
                     {
-                        m_IError |= 0x200;
+                        m_IError |= IError.Err_McMode;
                         DeviceError(DevNum, m_IError);
                         Timer1.Enabled = true;
                         return 0;
@@ -3140,7 +3140,7 @@ namespace USB
             EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 8, ref m_IError);
             // The reply gives the pin levels of ports A, B and C in [0], [1] and [2].
             EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 1, ref Buffer, 0, 3, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 SetDeviceDisabled(DevNum);
                 DeviceError(DevNum, m_IError);
@@ -3177,7 +3177,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -3185,7 +3185,7 @@ namespace USB
 
             if ((Device[DevNum].Enabled == false))
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -3196,7 +3196,7 @@ namespace USB
                 case 0:
                     if (Device[DevNum].MethodesFree.PortA_Free == false)
                     {
-                        m_IError |= 0x200;
+                        m_IError |= IError.Err_McMode;
                         DeviceError(DevNum, m_IError);
                         Timer1.Enabled = true;
                         return;
@@ -3205,7 +3205,7 @@ namespace USB
                 case 1:
                     if (Device[DevNum].MethodesFree.PortB_Free == false)
                     {
-                        m_IError |= 0x200;
+                        m_IError |= IError.Err_McMode;
                         DeviceError(DevNum, m_IError);
                         Timer1.Enabled = true;
                         return;
@@ -3214,7 +3214,7 @@ namespace USB
                 case 2:
                     if (Device[DevNum].MethodesFree.PortC_Free == false)
                     {
-                        m_IError |= 0x200;
+                        m_IError |= IError.Err_McMode;
                         DeviceError(DevNum, m_IError);
                         Timer1.Enabled = true;
                         return;
@@ -3242,7 +3242,7 @@ namespace USB
                 case 0x80:
                     break;
                 default:
-                    m_IError |= 0x1000;
+                    m_IError |= IError.Err_PinNumber;
                     DeviceError(DevNum, m_IError);
                     Timer1.Enabled = true;
                     return;
@@ -3274,7 +3274,7 @@ namespace USB
             Buffer[6] = Device[DevNum].ZRegs.ZRegOutB;
             Buffer[7] = Device[DevNum].ZRegs.ZRegOutC;
             EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 8, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 SetDeviceDisabled(DevNum);
                 DeviceError(DevNum, m_IError);
@@ -3296,7 +3296,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -3304,7 +3304,7 @@ namespace USB
 
             if ((Device[DevNum].Enabled == false))
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -3315,7 +3315,7 @@ namespace USB
                 case 0:
                     if (Device[DevNum].MethodesFree.PortA_Free == false)
                     {
-                        m_IError |= 0x200;
+                        m_IError |= IError.Err_McMode;
                         DeviceError(DevNum, m_IError);
                         Timer1.Enabled = true;
                         return;
@@ -3324,7 +3324,7 @@ namespace USB
                 case 1:
                     if (Device[DevNum].MethodesFree.PortB_Free == false)
                     {
-                        m_IError |= 0x200;
+                        m_IError |= IError.Err_McMode;
                         DeviceError(DevNum, m_IError);
                         Timer1.Enabled = true;
                         return;
@@ -3333,7 +3333,7 @@ namespace USB
                 case 2:
                     if (Device[DevNum].MethodesFree.PortC_Free == false)
                     {
-                        m_IError |= 0x200;
+                        m_IError |= IError.Err_McMode;
                         DeviceError(DevNum, m_IError);
                         Timer1.Enabled = true;
                         return;
@@ -3360,7 +3360,7 @@ namespace USB
                 case 0x80:
                     break;
                 default:
-                    m_IError |= 0x1000;
+                    m_IError |= IError.Err_PinNumber;
                     DeviceError(DevNum, m_IError);
                     Timer1.Enabled = true;
                     return;
@@ -3392,7 +3392,7 @@ namespace USB
             Buffer[6] = Device[DevNum].ZRegs.ZRegOutB;
             Buffer[7] = Device[DevNum].ZRegs.ZRegOutC;
             EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 8, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 SetDeviceDisabled(DevNum);
                 DeviceError(DevNum, m_IError);
@@ -3416,7 +3416,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return 0;
@@ -3424,7 +3424,7 @@ namespace USB
 
             if ((Device[DevNum].Enabled == false))
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return 0;
@@ -3435,7 +3435,7 @@ namespace USB
                 case 0:
                     if (Device[DevNum].MethodesFree.PortA_Free == false)
                     {
-                        m_IError |= 0x200;
+                        m_IError |= IError.Err_McMode;
                         DeviceError(DevNum, m_IError);
                         Timer1.Enabled = true;
                         return 0;
@@ -3444,7 +3444,7 @@ namespace USB
                 case 1:
                     if (Device[DevNum].MethodesFree.PortB_Free == false)
                     {
-                        m_IError |= 0x200;
+                        m_IError |= IError.Err_McMode;
                         Timer1.Enabled = true;
                         DeviceError(DevNum, m_IError);
                         return 0;
@@ -3453,7 +3453,7 @@ namespace USB
                 case 2:
                     if (Device[DevNum].MethodesFree.PortC_Free == false)
                     {
-                        m_IError |= 0x200;
+                        m_IError |= IError.Err_McMode;
                         DeviceError(DevNum, m_IError);
                         Timer1.Enabled = true;
                         return 0;
@@ -3480,7 +3480,7 @@ namespace USB
                 case 0x80:
                     break;
                 default:
-                    m_IError |= 0x1000;
+                    m_IError |= IError.Err_PinNumber;
                     DeviceError(DevNum, m_IError);
                     Timer1.Enabled = true;
                     return 0;
@@ -3492,11 +3492,11 @@ namespace USB
             // The read request and the reply both use the same ten-byte buffer. The reply
             // overwrites bytes 0..2.
             EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 8, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
                 SetDeviceDisabled(DevNum);
 
             EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 1, ref Buffer, 0, 3, ref m_IError);
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 SetDeviceDisabled(DevNum);
                 DeviceError(DevNum, m_IError);
@@ -3556,7 +3556,7 @@ namespace USB
             m_IError = 0;
             if (DevNum > 0x1F)
             {
-                m_IError |= 0x2;
+                m_IError |= IError.Err_DeviceNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -3564,7 +3564,7 @@ namespace USB
 
             if ((Device[DevNum].Enabled == false))
             {
-                m_IError |= 0x8;
+                m_IError |= IError.Err_IsDisabled;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -3573,7 +3573,7 @@ namespace USB
             // Interrupts require Port C access, so only modes 2, 4, 5 and 6 allow them.
             if (Device[DevNum].MethodesFree.PortC_Free == false)
             {
-                m_IError |= 0x200;
+                m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -3581,7 +3581,7 @@ namespace USB
 
             if (IntNum > 1)
             {
-                m_IError |= 0x8000;
+                m_IError |= IError.Err_InterruptNumber;
                 DeviceError(DevNum, m_IError);
                 Timer1.Enabled = true;
                 return;
@@ -3604,7 +3604,7 @@ namespace USB
                 Device[DevNum].ExtInterrupt0 = true;
             else
                 Device[DevNum].ExtInterrupt1 = true;
-            if ((m_IError & 0x10) == 0x10)
+            if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
             {
                 SetDeviceDisabled(DevNum);
                 DeviceError(DevNum, m_IError);
@@ -3647,13 +3647,13 @@ namespace USB
                         Buffer[1] = GetInt;
                         EZUSB.iBulk_Write(Device[I].DeviceHandle, 2, Buffer, 0, 8, ref m_IError);
                         EZUSB.iBulk_Read(Device[I].DeviceHandle, 1, ref Buffer[0], ref m_IError);
-                        if ((m_IError & 0x10) == 0x10)
+                        if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
                         {
                             // A transfer failure inside the poll is reported with its own code,
                             // 0x10000, in place of the accumulated bits. Because this runs on the
                             // timer thread, an exception thrown here when ThrowException is set
                             // does not reach the code that called the library.
-                            m_IError = 0x10000;
+                            m_IError = IError.Err_InterruptHandling;
                             SetDeviceDisabled(I);
                             DeviceError(I, m_IError);
                         }
@@ -3896,52 +3896,52 @@ namespace USB
                 Exception newEx = new Exception();
                 switch (ErrorNumber)
                 {
-                    case 0x0001:
+                    case IError.Err_DeviceHandle:
                         strMsg = "Das Öffnen des Treibers ist fehlgeschlagen ! / konstant = 0x0001";
                         break;
-                    case 0x0002:
+                    case IError.Err_DeviceNumber:
                         strMsg = "Es wurde eine unzulässige Device-Nummer übergeben ! (zulässig 0 .. 31)";
                         break;
-                    case 0x0004:
+                    case IError.Err_DriverName:
                         strMsg = "Unzulässiger Treibername ! - Alle Devices müssen über den selben Treiber angesprochen werden (z.B.: 'EZUSB') / konstant = 0x0004";
                         break;
-                    case 0x0008:
+                    case IError.Err_IsDisabled:
                         strMsg = "Aufgerufene Methode bei inaktivem Controller unzulässig ! / konstant = 0x0008";
                         break;
-                    case 0x0010:
+                    case IError.Err_DeviceIOCtl:
                         strMsg = "API-Routine 'DeviceIoControl' ist fehlgeschlagen ! / konstant = 0x0010";
                         break;
-                    case 0x0020:
+                    case IError.Err_AI2CNotAck:
                         strMsg = "Der I2C-Slave mit der angegebenen Adresse hat kein Acknoledge gesendet ! / konstant = 0x0020";
                         break;
-                    case 0x0040:
+                    case IError.Err_DI2CNotAck:
                         strMsg = "Beim Datentransfer wurde vom Slave kein Acknoledge gesendet ! / konstant = 0x0040";
                         break;
-                    case 0x0080:
+                    case IError.Err_I2CBus:
                         strMsg = "Fehler auf dem I2C-Bus aufgetreten ! / konstant = 0x0080";
                         break;
-                    case 0x0100:
+                    case IError.Err_Array:
                         strMsg = "Array hat unzulässige Dimension ! (z.B. kleiner 2 Elemente) / konstant = 0x0100";
                         break;
-                    case 0x0200:
+                    case IError.Err_McMode:
                         strMsg = "Die aufgerufene Methode ist im gewählten Controllermodus nicht verfügbar ! / konstant = 0x0200";
                         break;
-                    case 0x0400:
+                    case IError.Err_Pointer:
                         strMsg = "Übergebene RAM- oder EEP-Adresse ist unzulässig ! / konstant = 0x0400";
                         break;
-                    case 0x0800:
+                    case IError.Err_DownLoadFile:
                         strMsg = "Übergebener Pfad oder Datei existiert nicht / hat falsches Format / lässt sich nicht öffnen / konstant = 0x0800";
                         break;
-                    case 0x2000:
+                    case IError.Err_EEPType:
                         strMsg = "Übergebener Parameter fr EEP_Type ist unzulässig ! (Konstanten siehe Klasse EEPType) / konstant = 0x2000";
                         break;
-                    case 0x4000:
+                    case IError.Err_ClockDelay:
                         strMsg = "Parameter für 'ClockDelay' ist grösser 7 ! / konstant = 0x4000";
                         break;
-                    case 0x8000:
+                    case IError.Err_InterruptNumber:
                         strMsg = "Interruptnummer ist unzulässig / konstant = 0x8000";
                         break;
-                    case 0x10000:
+                    case IError.Err_InterruptHandling:
                         strMsg = "Fehler bei Interrupt-Routine / konstant = 0x10000";
                         break;
                 }
