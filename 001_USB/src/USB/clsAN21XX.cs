@@ -277,29 +277,29 @@ namespace USB
             // no reset, but is still stored as MC_Mode.
             switch (MC_Mode)
             {
-                case 0:
+                case MC_Modi.CommonMode:
                     break;
-                case 1:
+                case MC_Modi.IMode_1:
                     FillBuffer.ArrayIMode_1(ref Buffer);
                     break;
-                case 2:
+                case MC_Modi.IMode_2:
                     FillBuffer.ArrayIMode_2(ref Buffer);
                     break;
-                case 3:
+                case MC_Modi.IMode_3:
                     FillBuffer.ArrayIMode_3(ref Buffer);
                     break;
-                case 4:
+                case MC_Modi.IMode_4:
                     FillBuffer.ArrayIMode_4(ref Buffer);
                     break;
-                case 5:
+                case MC_Modi.IMode_5:
                     FillBuffer.ArrayIMode_5(ref Buffer);
                     break;
-                case 6:
+                case MC_Modi.SimpleMode:
                     FillBuffer.ArraySimpleMode(ref Buffer);
                     break;
             }
 
-            if (MC_Mode != 0)
+            if (MC_Mode != MC_Modi.CommonMode)
             {
                 // Reset, RAM image and start must come in this order so the controller runs the
                 // newly loaded code. iSetInterface then selects alternate setting 1 of interface
@@ -1274,11 +1274,11 @@ namespace USB
             // data-bus-only overloads.
             switch (Device[DevNum].MC_Mode)
             {
-                case 1:
+                case MC_Modi.IMode_1:
                     break;
-                case 3:
+                case MC_Modi.IMode_3:
                     break;
-                case 5:
+                case MC_Modi.IMode_5:
                     break;
                 default:
                     m_IError |= IError.Err_McMode;
@@ -1331,9 +1331,9 @@ namespace USB
 
             switch (Device[DevNum].MC_Mode)
             {
-                case 2:
+                case MC_Modi.IMode_2:
                     break;
-                case 4:
+                case MC_Modi.IMode_4:
                     break;
                 default:
                     m_IError |= IError.Err_McMode;
@@ -1398,11 +1398,11 @@ namespace USB
 
             switch (Device[DevNum].MC_Mode)
             {
-                case 1:
+                case MC_Modi.IMode_1:
                     break;
-                case 3:
+                case MC_Modi.IMode_3:
                     break;
-                case 5:
+                case MC_Modi.IMode_5:
                     break;
                 default:
                     m_IError |= IError.Err_McMode;
@@ -1483,7 +1483,7 @@ namespace USB
                 return;
             }
 
-            if (Device[DevNum].MC_Mode != 1)
+            if (Device[DevNum].MC_Mode != MC_Modi.IMode_1)
             {
                 m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
@@ -1571,12 +1571,12 @@ namespace USB
 
             switch (Device[DevNum].MC_Mode)
             {
-                case 2:
+                case MC_Modi.IMode_2:
                     break;
-                case 4:
+                case MC_Modi.IMode_4:
                     break;
                 // Mode 3 is listed separately but gets the same rejection as the default case.
-                case 3:
+                case MC_Modi.IMode_3:
                     m_IError |= IError.Err_McMode;
                     DeviceError(DevNum, m_IError);
                     Timer1.Enabled = true;
@@ -1651,11 +1651,11 @@ namespace USB
 
             switch (Device[DevNum].MC_Mode)
             {
-                case 1:
+                case MC_Modi.IMode_1:
                     break;
-                case 3:
+                case MC_Modi.IMode_3:
                     break;
-                case 5:
+                case MC_Modi.IMode_5:
                     break;
                 default:
                     m_IError |= IError.Err_McMode;
@@ -1713,11 +1713,11 @@ namespace USB
 
             switch (Device[DevNum].MC_Mode)
             {
-                case 2:
+                case MC_Modi.IMode_2:
                     break;
-                case 4:
+                case MC_Modi.IMode_4:
                     break;
-                case 3:
+                case MC_Modi.IMode_3:
                     m_IError |= IError.Err_McMode;
                     DeviceError(DevNum, m_IError);
                     Timer1.Enabled = true;
@@ -1784,11 +1784,11 @@ namespace USB
 
             switch (Device[DevNum].MC_Mode)
             {
-                case 1:
+                case MC_Modi.IMode_1:
                     break;
-                case 3:
+                case MC_Modi.IMode_3:
                     break;
-                case 5:
+                case MC_Modi.IMode_5:
                     break;
                 default:
                     m_IError |= IError.Err_McMode;
@@ -1859,7 +1859,7 @@ namespace USB
                 return;
             }
 
-            if (Device[DevNum].MC_Mode != 1)
+            if (Device[DevNum].MC_Mode != MC_Modi.IMode_1)
             {
                 m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
@@ -1948,11 +1948,11 @@ namespace USB
 
             switch (Device[DevNum].MC_Mode)
             {
-                case 2:
+                case MC_Modi.IMode_2:
                     break;
-                case 4:
+                case MC_Modi.IMode_4:
                     break;
-                case 3:
+                case MC_Modi.IMode_3:
                     m_IError |= IError.Err_McMode;
                     DeviceError(DevNum, m_IError);
                     Timer1.Enabled = true;
@@ -2021,7 +2021,7 @@ namespace USB
                 return;
             }
 
-            if (Device[DevNum].MC_Mode == 0)
+            if (Device[DevNum].MC_Mode == MC_Modi.CommonMode)
             {
                 m_IError |= IError.Err_McMode;
                 DeviceError(DevNum, m_IError);
@@ -2378,7 +2378,7 @@ namespace USB
                 return 0;
             }
 
-            if (EEPROM > 9)
+            if (EEPROM > EEPType.C256)
             {
                 m_IError |= IError.Err_EEPType;
                 DeviceError(DevNum, m_IError);
@@ -2467,7 +2467,7 @@ namespace USB
                 return;
             }
 
-            if (EEPROM > 9)
+            if (EEPROM > EEPType.C256)
             {
                 m_IError |= IError.Err_EEPType;
                 DeviceError(DevNum, m_IError);
@@ -2651,7 +2651,7 @@ namespace USB
                 return;
             }
 
-            if (EEPROM > 9)
+            if (EEPROM > EEPType.C256)
             {
                 m_IError |= IError.Err_EEPType;
                 DeviceError(DevNum, m_IError);
@@ -2736,7 +2736,7 @@ namespace USB
                 return;
             }
 
-            if (EEPROM > 9)
+            if (EEPROM > EEPType.C256)
             {
                 m_IError |= IError.Err_EEPType;
                 DeviceError(DevNum, m_IError);
@@ -2912,7 +2912,7 @@ namespace USB
             // registers.
             switch (PortName)
             {
-                case 0:
+                case Ports.PortA:
                     if (Device[DevNum].MethodesFree.PortA_Free == false)
                     {
                         m_IError |= IError.Err_McMode;
@@ -2921,7 +2921,7 @@ namespace USB
                         return;
                     }
                     break;
-                case 1:
+                case Ports.PortB:
                     if (Device[DevNum].MethodesFree.PortB_Free == false)
                     {
                         m_IError |= IError.Err_McMode;
@@ -2930,7 +2930,7 @@ namespace USB
                         return;
                     }
                     break;
-                case 2:
+                case Ports.PortC:
                     if (Device[DevNum].MethodesFree.PortC_Free == false)
                     {
                         m_IError |= IError.Err_McMode;
@@ -2943,17 +2943,17 @@ namespace USB
 
             switch (PortName)
             {
-                case 0:
+                case Ports.PortA:
                     Device[DevNum].ZRegs.ZRegDirA = Pins;
                     break;
-                case 1:
+                case Ports.PortB:
                     Device[DevNum].ZRegs.ZRegDirB = Pins;
                     break;
-                case 2:
+                case Ports.PortC:
                     // In mode 5 only the lower six pins of port C are taken from Pins. Bit 7 is
                     // always set as output and bit 6 as input. Example: Pins 0xFF gives 0x3F +
                     // 0x80 = 0xBF.
-                    if (Device[DevNum].MC_Mode == 5)
+                    if (Device[DevNum].MC_Mode == MC_Modi.IMode_5)
                         Device[DevNum].ZRegs.ZRegDirC = (byte)((Byte)(Pins & 0x3F) + 0x80);
                     else
                         Device[DevNum].ZRegs.ZRegDirC = Pins;
@@ -3009,7 +3009,7 @@ namespace USB
 
             switch (PortName)
             {
-                case 0:
+                case Ports.PortA:
                     if (Device[DevNum].MethodesFree.PortA_Free == false)
                     {
                         m_IError |= IError.Err_McMode;
@@ -3018,7 +3018,7 @@ namespace USB
                         return;
                     }
                     break;
-                case 1:
+                case Ports.PortB:
                     if (Device[DevNum].MethodesFree.PortB_Free == false)
                     {
                         m_IError |= IError.Err_McMode;
@@ -3027,7 +3027,7 @@ namespace USB
                         return;
                     }
                     break;
-                case 2:
+                case Ports.PortC:
                     if (Device[DevNum].MethodesFree.PortC_Free == false)
                     {
                         m_IError |= IError.Err_McMode;
@@ -3040,16 +3040,16 @@ namespace USB
 
             switch (PortName)
             {
-                case 0:
+                case Ports.PortA:
                     Device[DevNum].ZRegs.ZRegOutA = PortValue;
                     break;
-                case 1:
+                case Ports.PortB:
                     Device[DevNum].ZRegs.ZRegOutB = PortValue;
                     break;
-                case 2:
+                case Ports.PortC:
                     // In mode 5 the top two bits of port C output are kept at zero. Example: 0xFF
                     // gives 0x3F.
-                    if (Device[DevNum].MC_Mode == 5)
+                    if (Device[DevNum].MC_Mode == MC_Modi.IMode_5)
                         Device[DevNum].ZRegs.ZRegOutC = (byte)(PortValue & 0x3F);
                     else
                         Device[DevNum].ZRegs.ZRegOutC = PortValue;
@@ -3103,7 +3103,7 @@ namespace USB
 
             switch (PortName)
             {
-                case 0:
+                case Ports.PortA:
                     if (Device[DevNum].MethodesFree.PortA_Free == false)
                     {
                         m_IError |= IError.Err_McMode;
@@ -3112,7 +3112,7 @@ namespace USB
                         return 0;
                     }
                     break;
-                case 1:
+                case Ports.PortB:
                     if (Device[DevNum].MethodesFree.PortB_Free == false)
                     {
                         m_IError |= IError.Err_McMode;
@@ -3121,7 +3121,7 @@ namespace USB
                         return 0;
                     }
                     break;
-                case 2:
+                case Ports.PortC:
                     if (Device[DevNum].MethodesFree.PortC_Free == false)
                     {
                         m_IError |= IError.Err_McMode;
@@ -3150,11 +3150,11 @@ namespace USB
             Timer1.Enabled = true;
             switch (PortName)
             {
-                case 0:
+                case Ports.PortA:
                     return Buffer[0];
-                case 1:
+                case Ports.PortB:
                     return Buffer[1];
-                case 2:
+                case Ports.PortC:
                     return Buffer[2];
             }
             // This line is reached only for PortName above 2, which returns 0 with I_Error still
@@ -3193,7 +3193,7 @@ namespace USB
 
             switch (PortName)
             {
-                case 0:
+                case Ports.PortA:
                     if (Device[DevNum].MethodesFree.PortA_Free == false)
                     {
                         m_IError |= IError.Err_McMode;
@@ -3202,7 +3202,7 @@ namespace USB
                         return;
                     }
                     break;
-                case 1:
+                case Ports.PortB:
                     if (Device[DevNum].MethodesFree.PortB_Free == false)
                     {
                         m_IError |= IError.Err_McMode;
@@ -3211,7 +3211,7 @@ namespace USB
                         return;
                     }
                     break;
-                case 2:
+                case Ports.PortC:
                     if (Device[DevNum].MethodesFree.PortC_Free == false)
                     {
                         m_IError |= IError.Err_McMode;
@@ -3225,21 +3225,21 @@ namespace USB
             // Pin must be a single-bit mask. Combined masks such as 0x03 are rejected with 0x1000.
             switch (Pin)
             {
-                case 0x01:
+                case Pins.Pin0:
                     break;
-                case 0x02:
+                case Pins.Pin1:
                     break;
-                case 0x04:
+                case Pins.Pin2:
                     break;
-                case 0x08:
+                case Pins.Pin3:
                     break;
-                case 0x10:
+                case Pins.Pin4:
                     break;
-                case 0x20:
+                case Pins.Pin5:
                     break;
-                case 0x40:
+                case Pins.Pin6:
                     break;
-                case 0x80:
+                case Pins.Pin7:
                     break;
                 default:
                     m_IError |= IError.Err_PinNumber;
@@ -3250,17 +3250,17 @@ namespace USB
 
             switch (PortName)
             {
-                case 0:
+                case Ports.PortA:
                     Device[DevNum].ZRegs.ZRegOutA = (byte)(Device[DevNum].ZRegs.ZRegOutA | (Byte)Pin);
                     break;
-                case 1:
+                case Ports.PortB:
                     Device[DevNum].ZRegs.ZRegOutB = (byte)(Device[DevNum].ZRegs.ZRegOutB | (Byte)Pin);
                     break;
-                case 2:
+                case Ports.PortC:
                     Device[DevNum].ZRegs.ZRegOutC = (byte)(Device[DevNum].ZRegs.ZRegOutC | (Byte)Pin);
                     // In mode 5, setting bit 6 or 7 of port C has no effect, because the mask is
                     // applied after the OR.
-                    if (Device[DevNum].MC_Mode == 5)
+                    if (Device[DevNum].MC_Mode == MC_Modi.IMode_5)
                         Device[DevNum].ZRegs.ZRegOutC = (byte)(Device[DevNum].ZRegs.ZRegOutC & 0x3F);
                     break;
             }
@@ -3312,7 +3312,7 @@ namespace USB
 
             switch (PortName)
             {
-                case 0:
+                case Ports.PortA:
                     if (Device[DevNum].MethodesFree.PortA_Free == false)
                     {
                         m_IError |= IError.Err_McMode;
@@ -3321,7 +3321,7 @@ namespace USB
                         return;
                     }
                     break;
-                case 1:
+                case Ports.PortB:
                     if (Device[DevNum].MethodesFree.PortB_Free == false)
                     {
                         m_IError |= IError.Err_McMode;
@@ -3330,7 +3330,7 @@ namespace USB
                         return;
                     }
                     break;
-                case 2:
+                case Ports.PortC:
                     if (Device[DevNum].MethodesFree.PortC_Free == false)
                     {
                         m_IError |= IError.Err_McMode;
@@ -3343,21 +3343,21 @@ namespace USB
 
             switch (Pin)
             {
-                case 0x01:
+                case Pins.Pin0:
                     break;
-                case 0x02:
+                case Pins.Pin1:
                     break;
-                case 0x04:
+                case Pins.Pin2:
                     break;
-                case 0x08:
+                case Pins.Pin3:
                     break;
-                case 0x10:
+                case Pins.Pin4:
                     break;
-                case 0x20:
+                case Pins.Pin5:
                     break;
-                case 0x40:
+                case Pins.Pin6:
                     break;
-                case 0x80:
+                case Pins.Pin7:
                     break;
                 default:
                     m_IError |= IError.Err_PinNumber;
@@ -3368,15 +3368,15 @@ namespace USB
 
             switch (PortName)
             {
-                case 0:
+                case Ports.PortA:
                     // 255 - Pin equals the bitwise complement of a single-bit mask. Example: Pin
                     // 0x04 gives 0xFB.
                     Device[DevNum].ZRegs.ZRegOutA = (byte)(Device[DevNum].ZRegs.ZRegOutA & (Byte)(255 - Pin));
                     break;
-                case 1:
+                case Ports.PortB:
                     Device[DevNum].ZRegs.ZRegOutB = (byte)(Device[DevNum].ZRegs.ZRegOutB & (Byte)(255 - Pin));
                     break;
-                case 2:
+                case Ports.PortC:
                     // Unlike SetPortPin, no mode 5 mask is applied here. Clearing only removes
                     // bits, so it cannot set bits 6 or 7.
                     Device[DevNum].ZRegs.ZRegOutC = (byte)(Device[DevNum].ZRegs.ZRegOutC & (Byte)(255 - Pin));
@@ -3432,7 +3432,7 @@ namespace USB
 
             switch (PortName)
             {
-                case 0:
+                case Ports.PortA:
                     if (Device[DevNum].MethodesFree.PortA_Free == false)
                     {
                         m_IError |= IError.Err_McMode;
@@ -3441,7 +3441,7 @@ namespace USB
                         return 0;
                     }
                     break;
-                case 1:
+                case Ports.PortB:
                     if (Device[DevNum].MethodesFree.PortB_Free == false)
                     {
                         m_IError |= IError.Err_McMode;
@@ -3450,7 +3450,7 @@ namespace USB
                         return 0;
                     }
                     break;
-                case 2:
+                case Ports.PortC:
                     if (Device[DevNum].MethodesFree.PortC_Free == false)
                     {
                         m_IError |= IError.Err_McMode;
@@ -3463,21 +3463,21 @@ namespace USB
 
             switch (Pin)
             {
-                case 0x01:
+                case Pins.Pin0:
                     break;
-                case 0x02:
+                case Pins.Pin1:
                     break;
-                case 0x04:
+                case Pins.Pin2:
                     break;
-                case 0x08:
+                case Pins.Pin3:
                     break;
-                case 0x10:
+                case Pins.Pin4:
                     break;
-                case 0x20:
+                case Pins.Pin5:
                     break;
-                case 0x40:
+                case Pins.Pin6:
                     break;
-                case 0x80:
+                case Pins.Pin7:
                     break;
                 default:
                     m_IError |= IError.Err_PinNumber;
@@ -3506,15 +3506,15 @@ namespace USB
 
             switch (PortName)
             {
-                case 0:
+                case Ports.PortA:
                     if ((Buffer[0] & Pin) == 0)
                         AktRes = 0;
                     break;
-                case 1:
+                case Ports.PortB:
                     if ((Buffer[1] & Pin) == 0)
                         AktRes = 0;
                     break;
-                case 2:
+                case Ports.PortC:
                     if ((Buffer[2] & Pin) == 0)
                         AktRes = 0;
                     break;
@@ -3579,7 +3579,7 @@ namespace USB
                 return;
             }
 
-            if (IntNum > 1)
+            if (IntNum > Interrupt.EX1)
             {
                 m_IError |= IError.Err_InterruptNumber;
                 DeviceError(DevNum, m_IError);
@@ -3591,7 +3591,7 @@ namespace USB
             Buffer[1] = SetInt;
             // Command byte: bit 1 selects EX1 (clear means EX0) and bit 0 switches the input on.
             // Example: EX1 on gives 0x03, EX0 off gives 0x00.
-            if (IntNum == 1)
+            if (IntNum == Interrupt.EX1)
                 Buffer[2] = 0x02;
 
             if (State == true)
@@ -3600,7 +3600,7 @@ namespace USB
             EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 3, ref m_IError);
             // The poll flag is set to true even when State is false, so a switched-off input keeps
             // being polled until the device is disabled.
-            if (IntNum == 0)
+            if (IntNum == Interrupt.EX0)
                 Device[DevNum].ExtInterrupt0 = true;
             else
                 Device[DevNum].ExtInterrupt1 = true;
@@ -3682,7 +3682,7 @@ namespace USB
         {
             switch (Mode)
             {
-                case 0:
+                case MC_Modi.CommonMode:
                     Device.MethodesFree.Common_Free = true;
                     Device.MethodesFree.PB_Free = false;
                     Device.MethodesFree.I2C_Free = false;
@@ -3690,7 +3690,7 @@ namespace USB
                     Device.MethodesFree.PortB_Free = false;
                     Device.MethodesFree.PortC_Free = false;
                     break;
-                case 1:
+                case MC_Modi.IMode_1:
                     Device.MethodesFree.Common_Free = false;
                     Device.MethodesFree.PB_Free = true;
                     Device.MethodesFree.I2C_Free = true;
@@ -3698,7 +3698,7 @@ namespace USB
                     Device.MethodesFree.PortB_Free = false;
                     Device.MethodesFree.PortC_Free = false;
                     break;
-                case 2:
+                case MC_Modi.IMode_2:
                     Device.MethodesFree.Common_Free = false;
                     Device.MethodesFree.PB_Free = true;
                     Device.MethodesFree.I2C_Free = true;
@@ -3706,7 +3706,7 @@ namespace USB
                     Device.MethodesFree.PortB_Free = false;
                     Device.MethodesFree.PortC_Free = true;
                     break;
-                case 3:
+                case MC_Modi.IMode_3:
                     Device.MethodesFree.Common_Free = false;
                     Device.MethodesFree.PB_Free = true;
                     Device.MethodesFree.I2C_Free = true;
@@ -3714,7 +3714,7 @@ namespace USB
                     Device.MethodesFree.PortB_Free = false;
                     Device.MethodesFree.PortC_Free = false;
                     break;
-                case 4:
+                case MC_Modi.IMode_4:
                     Device.MethodesFree.Common_Free = false;
                     Device.MethodesFree.PB_Free = true;
                     Device.MethodesFree.I2C_Free = true;
@@ -3722,7 +3722,7 @@ namespace USB
                     Device.MethodesFree.PortB_Free = false;
                     Device.MethodesFree.PortC_Free = true;
                     break;
-                case 5:
+                case MC_Modi.IMode_5:
                     Device.MethodesFree.Common_Free = false;
                     Device.MethodesFree.PB_Free = true;
                     Device.MethodesFree.I2C_Free = true;
@@ -3730,7 +3730,7 @@ namespace USB
                     Device.MethodesFree.PortB_Free = false;
                     Device.MethodesFree.PortC_Free = true;
                     break;
-                case 6:
+                case MC_Modi.SimpleMode:
                     Device.MethodesFree.Common_Free = false;
                     Device.MethodesFree.PB_Free = false;
                     Device.MethodesFree.I2C_Free = true;
@@ -3773,7 +3773,7 @@ namespace USB
             // Types 0..6 use one pointer byte and get the EEP1B bus code, types 7..9 use two
             // and get EEP2B. Types 7..9 send the pointer's high byte as a separate address byte,
             // while 3..6 fold it into the slave address.
-            if (DevType < 7)
+            if (DevType < EEPType.C64)
                 Buffer[0] = (byte)EEP1B;
             else
                 Buffer[0] = (byte)EEP2B;
@@ -3794,22 +3794,22 @@ namespace USB
             Buffer[3] = (byte)(EEPPointer % 256);
             switch (DevType)
             {
-                case 0:
-                case 1:
-                case 2:
+                case EEPType.C00:
+                case EEPType.C01:
+                case EEPType.C02:
                     break;
-                case 3:
-                case 4:
+                case EEPType.C04:
+                case EEPType.C08:
                     // Folds the high pointer bits into the slave address above the R/W bit,
                     // clearing 1, 2 or 3 bits for types 3..4, 5 and 6. Example: type 5 with pointer
                     // 0x2A0 and SlaveAddr 0xA0 gives (0xA1 & 0xF9) + 2*2 = 0xA5, with low address
                     // byte 0xA0.
                     Buffer[2] = (byte)((Buffer[2] & 0xFD) + (2 * (EEPPointer / 256)));
                     break;
-                case 5:
+                case EEPType.C16:
                     Buffer[2] = (byte)((Buffer[2] & 0xF9) + (2 * (EEPPointer / 256)));
                     break;
-                case 6:
+                case EEPType.C32:
                     Buffer[2] = (byte)((Buffer[2] & 0xF1) + (2 * (EEPPointer / 256)));
                     break;
                 default:
@@ -3837,47 +3837,47 @@ namespace USB
             if (DirWrite)
             {
                 PageSize = 32;
-                if (DevType > 7) PageSize = 64;
-                if (DevType < 6) PageSize = 16;
-                if (DevType < 1) PageSize = 0;
+                if (DevType > EEPType.C64) PageSize = 64;
+                if (DevType < EEPType.C32) PageSize = 16;
+                if (DevType < EEPType.C01) PageSize = 0;
             }
             else
             {
                 PageSize = 0;
-                if (DevType < 7) PageSize = 256;
-                if (DevType < 3) PageSize = 0;
+                if (DevType < EEPType.C64) PageSize = 256;
+                if (DevType < EEPType.C04) PageSize = 0;
             }
 
             switch (DevType)
             {
-                case 0:
+                case EEPType.C00:
                     EEPSize = 16;
                     break;
-                case 1:
+                case EEPType.C01:
                     EEPSize = 128;
                     break;
-                case 2:
+                case EEPType.C02:
                     EEPSize = 256;
                     break;
-                case 3:
+                case EEPType.C04:
                     EEPSize = 512;
                     break;
-                case 4:
+                case EEPType.C08:
                     EEPSize = 1024;
                     break;
-                case 5:
+                case EEPType.C16:
                     EEPSize = 2048;
                     break;
-                case 6:
+                case EEPType.C32:
                     EEPSize = 4096;
                     break;
-                case 7:
+                case EEPType.C64:
                     EEPSize = 8192;
                     break;
-                case 8:
+                case EEPType.C128:
                     EEPSize = 16384;
                     break;
-                case 9:
+                case EEPType.C256:
                     EEPSize = (32768);
                     break;
             }
