@@ -19,11 +19,6 @@ internal class EZUSB
     private const uint FILE_SHARE_WRITE = 0x00000002;
     private const uint FILE_SHARE_READ = 0x00000001;
     private const uint OPEN_EXISTING = 3;
-    /// <summary>
-    /// CreateFile returns this value, seen as -1 through the int return type, when the device
-    /// cannot be opened. Callers should compare the handle against -1.
-    /// </summary>
-    private const uint InvalideDeviceHandle = 0xffffffff;
 
     // IoControlCode to Device driver
     private const uint IOCTL_Ezusb_GET_DEVICE_DESCRIPTOR = 2236420;
@@ -290,13 +285,8 @@ internal class EZUSB
         int Handle)
     {
         // used kernel32.API
-        bool success = false;
-        // The handle is passed to CloseHandle as an int, so lHandle does not take part in the
-        // call.
-        uint lHandle = (uint)Handle;
-
         // The result of CloseHandle is not reported to the caller.
-        success = CloseHandle(Handle);
+        CloseHandle(Handle);
     }
 
 
@@ -384,12 +374,11 @@ internal class EZUSB
         // The signed pipe number is reinterpreted as uint, so -1 is sent as 0xFFFFFFFF.
         uint PipeNum;
         uint RetByte = 0;
-        bool success = false;
 
         PipeNum = (uint)PipeNumber;
 
         // No output buffer is passed. The result is not reported back to the caller.
-        success = SavePipeHandling(Handle, IOCTL_Ezusb_ABORTPIPE, ref PipeNum, Marshal.SizeOf(PipeNum),
+        SavePipeHandling(Handle, IOCTL_Ezusb_ABORTPIPE, ref PipeNum, Marshal.SizeOf(PipeNum),
                     0, 0, ref RetByte, 0);
     }
 
@@ -400,7 +389,6 @@ internal class EZUSB
         int Handle,
         int PipeNumber)
     {
-        bool success = false;
         uint PipeNum;
         uint RetByte = 0;
 
@@ -409,7 +397,7 @@ internal class EZUSB
 
         // Resetting uses the same input layout as aborting, and only the IOCTL code differs. The
         // result is not reported.
-        success = SavePipeHandling(Handle, IOCTL_Ezusb_RESETPIPE, ref PipeNum, Marshal.SizeOf(PipeNum),
+        SavePipeHandling(Handle, IOCTL_Ezusb_RESETPIPE, ref PipeNum, Marshal.SizeOf(PipeNum),
                     0, 0, ref RetByte, 0);
     }
 
@@ -434,7 +422,7 @@ internal class EZUSB
         // Only the low 16 bits of the address are kept. For example, 0x12345 becomes 0x2345.
         InRequest.Value = (ushort)Addr;
         InRequest.Index = 0;
-        InRequest.Length = (ushort)1;
+        InRequest.Length = 1;
         InRequest.Direction = DirectionRead;
         InRequest.Data = 0;
         int sizeReq = Marshal.SizeOf(InRequest);
@@ -466,7 +454,7 @@ internal class EZUSB
         // The address is cut to 16 bits in the same way as in iRAM_Read.
         InRequest.Value = (ushort)Addr;
         InRequest.Index = 0;
-        InRequest.Length = (ushort)1;
+        InRequest.Length = 1;
         InRequest.Direction = DirectionWrite;
         // For a single-byte write, the data byte travels inside the request struct. No separate
         // output buffer is used.

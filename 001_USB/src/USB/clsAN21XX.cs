@@ -2399,7 +2399,7 @@ namespace USB
                 return 0;
             }
 
-            Byte EEPAddr = SetEEP_CrtlArray(false, EEPROM, SlaveAddr, EEPPointer, 1, ref Buffer);
+            SetEEP_CrtlArray(false, EEPROM, SlaveAddr, EEPPointer, 1, ref Buffer);
             EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 5, ref m_IError);
             EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 1, ref Buffer, 0, 2, ref m_IError);
             if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
@@ -2502,7 +2502,7 @@ namespace USB
             int Adr = EEPPointer;
             if (PageSize == 0)
             {
-                Byte EEPAddr = SetEEP_CrtlArray(false, EEPROM, SlaveAddr, EEPPointer, ByteCnt, ref Buffer);
+                SetEEP_CrtlArray(false, EEPROM, SlaveAddr, EEPPointer, ByteCnt, ref Buffer);
                 // The single-transfer path sends seven header bytes. SetEEP_CrtlArray uses only
                 // six (or seven with two-byte addressing), and the last byte sent is whatever the
                 // buffer held.
@@ -2547,7 +2547,7 @@ namespace USB
                     // the status reply on pipe 1 rather than on pipe 3.
                     if (BCount == 1)
                     {
-                        Byte EEPAddr = SetEEP_CrtlArray(false, EEPROM, SlaveAddr, Adr, 1, ref Buffer);
+                        SetEEP_CrtlArray(false, EEPROM, SlaveAddr, Adr, 1, ref Buffer);
                         EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 5, ref m_IError);
                         EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 1, ref Buffer, 0, 2, ref m_IError);
                         if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
@@ -2573,7 +2573,7 @@ namespace USB
                     }
                     else
                     {
-                        Byte EEPAddr = SetEEP_CrtlArray(false, EEPROM, SlaveAddr, Adr, BCount, ref Buffer);
+                        SetEEP_CrtlArray(false, EEPROM, SlaveAddr, Adr, BCount, ref Buffer);
                         EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 5, ref m_IError);
                         EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 3, ref bArray, BOffset, BCount, ref m_IError);
                         EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 1, ref Buffer, 0, 2, ref m_IError);
@@ -2954,7 +2954,7 @@ namespace USB
                     // always set as output and bit 6 as input. Example: Pins 0xFF gives 0x3F +
                     // 0x80 = 0xBF.
                     if (Device[DevNum].MC_Mode == MC_Modi.IMode_5)
-                        Device[DevNum].ZRegs.ZRegDirC = (byte)((Byte)(Pins & 0x3F) + 0x80);
+                        Device[DevNum].ZRegs.ZRegDirC = (byte)((Pins & 0x3F) + 0x80);
                     else
                         Device[DevNum].ZRegs.ZRegDirC = Pins;
                     break;
@@ -3251,13 +3251,13 @@ namespace USB
             switch (PortName)
             {
                 case Ports.PortA:
-                    Device[DevNum].ZRegs.ZRegOutA = (byte)(Device[DevNum].ZRegs.ZRegOutA | (Byte)Pin);
+                    Device[DevNum].ZRegs.ZRegOutA = (byte)(Device[DevNum].ZRegs.ZRegOutA | Pin);
                     break;
                 case Ports.PortB:
-                    Device[DevNum].ZRegs.ZRegOutB = (byte)(Device[DevNum].ZRegs.ZRegOutB | (Byte)Pin);
+                    Device[DevNum].ZRegs.ZRegOutB = (byte)(Device[DevNum].ZRegs.ZRegOutB | Pin);
                     break;
                 case Ports.PortC:
-                    Device[DevNum].ZRegs.ZRegOutC = (byte)(Device[DevNum].ZRegs.ZRegOutC | (Byte)Pin);
+                    Device[DevNum].ZRegs.ZRegOutC = (byte)(Device[DevNum].ZRegs.ZRegOutC | Pin);
                     // In mode 5, setting bit 6 or 7 of port C has no effect, because the mask is
                     // applied after the OR.
                     if (Device[DevNum].MC_Mode == MC_Modi.IMode_5)
@@ -3371,15 +3371,15 @@ namespace USB
                 case Ports.PortA:
                     // 255 - Pin equals the bitwise complement of a single-bit mask. Example: Pin
                     // 0x04 gives 0xFB.
-                    Device[DevNum].ZRegs.ZRegOutA = (byte)(Device[DevNum].ZRegs.ZRegOutA & (Byte)(255 - Pin));
+                    Device[DevNum].ZRegs.ZRegOutA = (byte)(Device[DevNum].ZRegs.ZRegOutA & (255 - Pin));
                     break;
                 case Ports.PortB:
-                    Device[DevNum].ZRegs.ZRegOutB = (byte)(Device[DevNum].ZRegs.ZRegOutB & (Byte)(255 - Pin));
+                    Device[DevNum].ZRegs.ZRegOutB = (byte)(Device[DevNum].ZRegs.ZRegOutB & (255 - Pin));
                     break;
                 case Ports.PortC:
                     // Unlike SetPortPin, no mode 5 mask is applied here. Clearing only removes
                     // bits, so it cannot set bits 6 or 7.
-                    Device[DevNum].ZRegs.ZRegOutC = (byte)(Device[DevNum].ZRegs.ZRegOutC & (Byte)(255 - Pin));
+                    Device[DevNum].ZRegs.ZRegOutC = (byte)(Device[DevNum].ZRegs.ZRegOutC & (255 - Pin));
                     break;
             }
 
@@ -3774,9 +3774,9 @@ namespace USB
             // and get EEP2B. Types 7..9 send the pointer's high byte as a separate address byte,
             // while 3..6 fold it into the slave address.
             if (DevType < EEPType.C64)
-                Buffer[0] = (byte)EEP1B;
+                Buffer[0] = EEP1B;
             else
-                Buffer[0] = (byte)EEP2B;
+                Buffer[0] = EEP2B;
 
             if (Write == true)
                 if (ByteCnt == 1)
@@ -3878,7 +3878,7 @@ namespace USB
                     EEPSize = 16384;
                     break;
                 case EEPType.C256:
-                    EEPSize = (32768);
+                    EEPSize = 32768;
                     break;
             }
         }
