@@ -571,7 +571,7 @@ internal class EZUSB
         ref int I_IError)
     {
         _BulkTransferControl BulkTransferControl;
-        uint RetByte1 = 0;
+        uint RetLen = 0;
         bool success = false;
 
         // The byte pipe number is widened into the uint field the driver reads.
@@ -580,7 +580,7 @@ internal class EZUSB
 
         // used kernel32.API
         success = SaveBulk_ReadByte(Handle, IOCTL_EZUSB_BULK_READ, ref BulkTransferControl, sizeControl,
-                    ref RetByte, 1, ref RetByte1, 0);
+                    ref RetByte, 1, ref RetLen, 0);
 
         if (!success)
             I_IError = I_IError | Err_DeviceIOCtl;
@@ -598,7 +598,7 @@ internal class EZUSB
         ref int I_IError)
     {
         _BulkTransferControl BulkTransferControl;
-        uint RetByte1 = 0;
+        uint RetLen = 0;
         bool success = false;
 
         // The pipe number is widened here as in the single-byte read.
@@ -607,7 +607,7 @@ internal class EZUSB
 
         // used kernel32.API
         success = SaveBulk_WriteByte(Handle, IOCTL_EZUSB_BULK_WRITE, ref BulkTransferControl,
-                     sizeControl, ref DByte, 1, ref RetByte1, 0);
+                     sizeControl, ref DByte, 1, ref RetLen, 0);
 
         if (!success)
             I_IError = I_IError | Err_DeviceIOCtl;
@@ -629,7 +629,7 @@ internal class EZUSB
         ref int I_IError)
     {
         _BulkTransferControl BulkTransferControl;
-        uint RetByte1 = 0;
+        uint RetLen = 0;
         bool success = false;
         // The driver fills a buffer of exactly Count bytes, not the caller's array.
         byte[] BlockBuffer = new byte[Count];
@@ -642,7 +642,7 @@ internal class EZUSB
 
         // used kernel32.API
         success = SaveBulk_ReadBlock(Handle, IOCTL_EZUSB_BULK_READ, ref BulkTransferControl,
-                    sizeControl, BlockBuffer, CurrentLength, ref RetByte1, 0);
+                    sizeControl, BlockBuffer, CurrentLength, ref RetLen, 0);
 
         // copy from structure to buffer
         BlockBuffer.CopyTo(Buffer, ArrayIndex);
@@ -666,7 +666,7 @@ internal class EZUSB
         ref int I_IError)
     {
         _BulkTransferControl BulkTransferControl;
-        uint RetByte1 = 0;
+        uint RetLen = 0;
         bool success = false;
         // The slice of the caller's array is copied out, so the driver gets a buffer starting at
         // index 0.
@@ -682,8 +682,8 @@ internal class EZUSB
         Array.Copy(Buffer, ArrayIndex, BlockBuffer, 0, Count);
 
         // used kernel32.API
-        success = SaveBulk_ReadBlock(Handle, IOCTL_EZUSB_BULK_WRITE, ref BulkTransferControl,
-                    sizeControl, BlockBuffer, CurrentLength, ref RetByte1, 0);
+        success = SaveBulk_WriteBlock(Handle, IOCTL_EZUSB_BULK_WRITE, ref BulkTransferControl,
+                    sizeControl, BlockBuffer, CurrentLength, ref RetLen, 0);
 
         if (!success)
             I_IError = I_IError | Err_DeviceIOCtl;

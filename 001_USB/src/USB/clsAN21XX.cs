@@ -2399,7 +2399,7 @@ namespace USB
                 return 0;
             }
 
-            SetEEP_CrtlArray(false, EEPROM, SlaveAddr, EEPPointer, 1, ref Buffer);
+            SetEEP_CtrlArray(false, EEPROM, SlaveAddr, EEPPointer, 1, ref Buffer);
             EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 5, ref m_IError);
             EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 1, ref Buffer, 0, 2, ref m_IError);
             if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
@@ -2502,8 +2502,8 @@ namespace USB
             int Adr = EEPPointer;
             if (PageSize == 0)
             {
-                SetEEP_CrtlArray(false, EEPROM, SlaveAddr, EEPPointer, ByteCnt, ref Buffer);
-                // The single-transfer path sends seven header bytes. SetEEP_CrtlArray uses only
+                SetEEP_CtrlArray(false, EEPROM, SlaveAddr, EEPPointer, ByteCnt, ref Buffer);
+                // The single-transfer path sends seven header bytes. SetEEP_CtrlArray uses only
                 // six (or seven with two-byte addressing), and the last byte sent is whatever the
                 // buffer held.
                 EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 7, ref m_IError);
@@ -2547,7 +2547,7 @@ namespace USB
                     // the status reply on pipe 1 rather than on pipe 3.
                     if (BCount == 1)
                     {
-                        SetEEP_CrtlArray(false, EEPROM, SlaveAddr, Adr, 1, ref Buffer);
+                        SetEEP_CtrlArray(false, EEPROM, SlaveAddr, Adr, 1, ref Buffer);
                         EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 5, ref m_IError);
                         EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 1, ref Buffer, 0, 2, ref m_IError);
                         if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
@@ -2573,7 +2573,7 @@ namespace USB
                     }
                     else
                     {
-                        SetEEP_CrtlArray(false, EEPROM, SlaveAddr, Adr, BCount, ref Buffer);
+                        SetEEP_CtrlArray(false, EEPROM, SlaveAddr, Adr, BCount, ref Buffer);
                         EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 5, ref m_IError);
                         EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 3, ref bArray, BOffset, BCount, ref m_IError);
                         EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 1, ref Buffer, 0, 2, ref m_IError);
@@ -2669,10 +2669,10 @@ namespace USB
                 return;
             }
 
-            Byte EEPAddr = SetEEP_CrtlArray(true, EEPROM, SlaveAddr, EEPPointer, 1, ref Buffer);
+            Byte DataIndex = SetEEP_CtrlArray(true, EEPROM, SlaveAddr, EEPPointer, 1, ref Buffer);
             // Writes the data byte at the returned index. It replaces the low count byte, and the
             // following byte (the high count, 0) completes the six-byte command.
-            Buffer[EEPAddr] = Data;
+            Buffer[DataIndex] = Data;
             EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 6, ref m_IError);
             EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 1, ref Buffer, 0, 2, ref m_IError);
             // Unlike the other methods, a driver failure here does not return early, so the status
@@ -2773,8 +2773,8 @@ namespace USB
             {
                 for (int i = 0; i < ByteCnt; i++)
                 {
-                    Byte EEPAddr = SetEEP_CrtlArray(true, EEPROM, SlaveAddr, EEPPointer + i, 1, ref Buffer);
-                    Buffer[EEPAddr] = bArray[i];
+                    Byte DataIndex = SetEEP_CtrlArray(true, EEPROM, SlaveAddr, EEPPointer + i, 1, ref Buffer);
+                    Buffer[DataIndex] = bArray[i];
                     EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 6, ref m_IError);
                     EZUSB.iBulk_Read(Device[DevNum].DeviceHandle, 1, ref Buffer, 0, 2, ref m_IError);
                     if ((m_IError & IError.Err_DeviceIOCtl) == IError.Err_DeviceIOCtl)
@@ -2815,8 +2815,8 @@ namespace USB
 
                     if (BCount == 1)
                     {
-                        Byte EEPAddr = SetEEP_CrtlArray(true, EEPROM, SlaveAddr, Adr, 1, ref Buffer);
-                        Buffer[EEPAddr] = bArray[BOffset];
+                        Byte DataIndex = SetEEP_CtrlArray(true, EEPROM, SlaveAddr, Adr, 1, ref Buffer);
+                        Buffer[DataIndex] = bArray[BOffset];
                         // The single-byte write in the paged path sends seven bytes, one more than
                         // the per-byte loop above.
                         EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 7, ref m_IError);
@@ -2842,7 +2842,7 @@ namespace USB
                     }
                     else
                     {
-                        Byte EEPAddr = SetEEP_CrtlArray(true, EEPROM, SlaveAddr, Adr, BCount, ref Buffer);
+                        SetEEP_CtrlArray(true, EEPROM, SlaveAddr, Adr, BCount, ref Buffer);
                         EZUSB.iBulk_Write(Device[DevNum].DeviceHandle, 2, Buffer, 0, 6, ref m_IError);
                         // The header goes on pipe 2, the page data on pipe 4, and the status is
                         // read on pipe 1 only after both, so the device reports the result of the
@@ -3621,17 +3621,17 @@ namespace USB
             // thread of System.Timers.Timer, so handlers run off the caller's thread. Like every
             // public method it holds the object's lock, so a poll and a call never run at once.
             Byte[] Buffer = new Byte[10];
-            Boolean A = false;
-            Boolean B = false;
+            Boolean EX0Subscribed = false;
+            Boolean EX1Subscribed = false;
 
             if (InterruptEX0 != null)
-                A = true;
+                EX0Subscribed = true;
 
             if (InterruptEX1 != null)
-                B = true;
+                EX1Subscribed = true;
 
             // With no subscriber on either event, the poll skips the USB traffic entirely.
-            if ((A == false) && (B == false))
+            if ((EX0Subscribed == false) && (EX1Subscribed == false))
                 return;
 
             // Stops the timer while polling so that a slow round over up to 32 devices does not
@@ -3661,10 +3661,10 @@ namespace USB
                         {
                             // Each event is invoked only when the device reports the bit and the
                             // event has a subscriber.
-                            if (((Buffer[0] & 1) == 1) && A)
+                            if (((Buffer[0] & 1) == 1) && EX0Subscribed)
                                 InterruptEX0(I);
 
-                            if (((Buffer[0] & 2) == 2) && B)
+                            if (((Buffer[0] & 2) == 2) && EX1Subscribed)
                                 InterruptEX1(I);
                         }
                     }
@@ -3767,7 +3767,7 @@ namespace USB
         /// The single-byte write puts its data byte at that same index, overwriting the low count
         /// byte, which is valid because the count is then 1.
         /// </summary>
-        Byte SetEEP_CrtlArray(Boolean Write, Byte DevType, Byte SlaveAddr, int EEPPointer, int ByteCnt, ref Byte[] Buffer)
+        Byte SetEEP_CtrlArray(Boolean Write, Byte DevType, Byte SlaveAddr, int EEPPointer, int ByteCnt, ref Byte[] Buffer)
         {
             Byte Index = 0;
             // Types 0..6 use one pointer byte and get the EEP1B bus code, types 7..9 use two
