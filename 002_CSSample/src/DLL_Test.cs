@@ -1405,9 +1405,9 @@ namespace CS_Sample
 			// Setting Checked here raises OptAN2131_CheckedChanged, which sets the window title.
 			OptAN2131.Checked = true;
 
-			// Index 7 is "C64" in the CBoxDevType list. The handlers pass SelectedIndex straight
-			// through as the EEPROM type, so the order of that list is part of the protocol.
-			CBoxDevType.SelectedIndex = 7;
+			// The handlers pass SelectedIndex straight through as the EEPROM type, so the order of
+			// the CBoxDevType list is part of the protocol.
+			CBoxDevType.SelectedIndex = USB.EEPType.C64;
 			CBoxPin.SelectedIndex = 0;
 
 			// Handlers are attached once, at load. Both counters are fed only through these two
@@ -1505,15 +1505,14 @@ namespace CS_Sample
 
 			if (AN21XX.GetDeviceEnabled(DevNum, ref CtrlMode) == false)	{
 
-				// The third argument is the interface mode. It is 0x02 for AN2131, 0x04 for AN2135
-				// and 0x00 for common mode, matching the option labels IMode_2, IMode_4 and
-				// CommonMode.
+				// The third argument is the interface mode: IMode_2 for AN2131, IMode_4 for AN2135
+				// and CommonMode, matching the option labels.
 				if (OptAN2131.Checked)
-					AN21XX.SetDeviceEnabled(DevNum, "EZUSB", 0x02, "HD","");
+					AN21XX.SetDeviceEnabled(DevNum, "EZUSB", USB.MC_Modi.IMode_2, "HD","");
 				else if (OptAN2135.Checked)
-					AN21XX.SetDeviceEnabled(DevNum, "EZUSB", 0x04, "HD","");
+					AN21XX.SetDeviceEnabled(DevNum, "EZUSB", USB.MC_Modi.IMode_4, "HD","");
 				else if (OptAN21XX.Checked)
-                    AN21XX.SetDeviceEnabled(DevNum, "EZUSB", 0x00, "HD", "");
+                    AN21XX.SetDeviceEnabled(DevNum, "EZUSB", USB.MC_Modi.CommonMode, "HD", "");
 				// Shown before the second GetDeviceEnabled call, so the flags reflect the enable
 				// attempt itself.
 				ShowError(AN21XX.I_Error);
@@ -1703,71 +1702,71 @@ namespace CS_Sample
 			// boxes. Every box is set or cleared on each call, so earlier flags never linger. For
 			// example, 0x22 checks Err_DeviceNumber and Err_AI2CNotAck. ShowError(0) clears them
 			// all.
-			if ((err & 0x1) == 0x1)
+			if ((err & USB.IError.Err_DeviceHandle) == USB.IError.Err_DeviceHandle)
 				Chck_Err_DeviceHandle.Checked = true;
 			else
 				Chck_Err_DeviceHandle.Checked = false;
-			if ((err & 0x2) == 0x2)
+			if ((err & USB.IError.Err_DeviceNumber) == USB.IError.Err_DeviceNumber)
 				Chck_Err_DeviceNumber.Checked = true;
 			else
 				Chck_Err_DeviceNumber.Checked = false;
-			if ((err & 0x4) == 0x4)
+			if ((err & USB.IError.Err_DriverName) == USB.IError.Err_DriverName)
 				Chck_Err_DriverName.Checked = true;
 			else
 				Chck_Err_DriverName.Checked = false;
-			if ((err & 0x8) == 0x8)
+			if ((err & USB.IError.Err_IsDisabled) == USB.IError.Err_IsDisabled)
 				Chck_Err_IsDisabled.Checked = true;
 			else
 				Chck_Err_IsDisabled.Checked = false;
-			if ((err & 0x10) == 0x10)
+			if ((err & USB.IError.Err_DeviceIOCtl) == USB.IError.Err_DeviceIOCtl)
 				Chck_Err_DeviceIOCtl.Checked = true;
 			else
 				Chck_Err_DeviceIOCtl.Checked = false;
-			if ((err & 0x20) == 0x20)
+			if ((err & USB.IError.Err_AI2CNotAck) == USB.IError.Err_AI2CNotAck)
 				Chck_Err_AI2CNotAck.Checked = true;
 			else
 				Chck_Err_AI2CNotAck.Checked = false;
-			if ((err & 0x40) == 0x40)
+			if ((err & USB.IError.Err_DI2CNotAck) == USB.IError.Err_DI2CNotAck)
 				Chck_Err_DI2CNotAck.Checked = true;
 			else
 				Chck_Err_DI2CNotAck.Checked = false;
-			if ((err & 0x80) == 0x80)
+			if ((err & USB.IError.Err_I2CBus) == USB.IError.Err_I2CBus)
 				Chck_Err_I2CBus.Checked = true;
 			else
 				Chck_Err_I2CBus.Checked = false;
-			if ((err & 0x100) == 0x100)
+			if ((err & USB.IError.Err_Array) == USB.IError.Err_Array)
 				Chck_Err_Array.Checked = true;
 			else
 				Chck_Err_Array.Checked = false;
-			if ((err & 0x200) == 0x200)
+			if ((err & USB.IError.Err_McMode) == USB.IError.Err_McMode)
 				Chck_Err_McMode.Checked = true;
 			else
 				Chck_Err_McMode.Checked = false;
-			if ((err & 0x400) == 0x400)
+			if ((err & USB.IError.Err_Pointer) == USB.IError.Err_Pointer)
 				Chck_Err_Pointer.Checked = true;
 			else
 				Chck_Err_Pointer.Checked = false;
-			if ((err & 0x800) == 0x800)
+			if ((err & USB.IError.Err_DownLoadFile) == USB.IError.Err_DownLoadFile)
 				Chck_Err_DownLoadFile.Checked = true;
 			else
 				Chck_Err_DownLoadFile.Checked = false;
-			if ((err & 0x1000) == 0x1000)
+			if ((err & USB.IError.Err_PinNumber) == USB.IError.Err_PinNumber)
 				Chck_Err_PinNumber.Checked = true;
 			else
 				Chck_Err_PinNumber.Checked = false;
-			if ((err & 0x2000) == 0x2000)
+			if ((err & USB.IError.Err_EEPType) == USB.IError.Err_EEPType)
 				Chck_Err_EEPType.Checked = true;
 			else
 				Chck_Err_EEPType.Checked = false;
-			if ((err & 0x4000) == 0x4000)
+			if ((err & USB.IError.Err_ClockDelay) == USB.IError.Err_ClockDelay)
 				Chck_Err_ClockDelay.Checked = true;
 			else
 				Chck_Err_ClockDelay.Checked = false;
-			if ((err & 0x8000) == 0x8000)
+			if ((err & USB.IError.Err_InterruptNumber) == USB.IError.Err_InterruptNumber)
 				Chck_Err_InterruptNumber.Checked = true;
 			else
 				Chck_Err_InterruptNumber.Checked = false;
-			if ((err & 0x10000) == 0x10000)
+			if ((err & USB.IError.Err_InterruptHandling) == USB.IError.Err_InterruptHandling)
 				Chck_Err_InterruptHandling.Checked = true;
 			else
 				Chck_Err_InterruptHandling.Checked = false;
@@ -2661,7 +2660,7 @@ namespace CS_Sample
 			// Turns the pin index into a one-bit mask: Pin0 gives 1, Pin5 gives 32 (0x20), Pin7
 			// gives 128. The double from Math.Pow is exact for 0..7, so the cast loses nothing.
 			byte DByte = (byte)System.Math.Pow(2, CBoxPin.SelectedIndex);
-			AN21XX.SetPortPin(0,USB.clsAN21XX.PortC, DByte);
+			AN21XX.SetPortPin(0,USB.Ports.PortC, DByte);
 			ShowError(AN21XX.I_Error);
 		}
 
@@ -2671,7 +2670,7 @@ namespace CS_Sample
 			TxtPinValue.BackColor = Color.White;
 			TxtPort.Text = "";
 			byte DByte = (byte)System.Math.Pow(2, CBoxPin.SelectedIndex);
-			AN21XX.ClearPortPin(0,USB.clsAN21XX.PortC, DByte);
+			AN21XX.ClearPortPin(0,USB.Ports.PortC, DByte);
 			ShowError(AN21XX.I_Error);
 		}
 
@@ -2681,7 +2680,7 @@ namespace CS_Sample
 			TxtPinValue.BackColor = Color.White;
 			TxtPort.Text = "";
 			byte PinMask = (byte)System.Math.Pow(2, CBoxPin.SelectedIndex);
-			byte DByte = AN21XX.ReadPortPin(0,USB.clsAN21XX.PortC, PinMask);
+			byte DByte = AN21XX.ReadPortPin(0,USB.Ports.PortC, PinMask);
 			if (AN21XX.I_Error == 0)	{
 				// Only a return value of exactly 1 shows "High". Any other value shows "Low".
 				if (DByte == 1)	{
@@ -2712,7 +2711,7 @@ namespace CS_Sample
 				PortVal = 0x00;
 				TxtPort.Text = "0";
 			}
-			AN21XX.SetPortDir(0,USB.clsAN21XX.PortC, PortVal);
+			AN21XX.SetPortDir(0,USB.Ports.PortC, PortVal);
 			if (AN21XX.I_Error == 0)
 				TxtPort.ForeColor = Color.Green;
 			else
@@ -2732,7 +2731,7 @@ namespace CS_Sample
 				PortVal = 0x00;
 				TxtPort.Text = "0";
 			}
-			AN21XX.SetPort(0, USB.clsAN21XX.PortC, PortVal);
+			AN21XX.SetPort(0, USB.Ports.PortC, PortVal);
 			if (AN21XX.I_Error == 0)
 				TxtPort.ForeColor = Color.Green;
 			else
@@ -2744,7 +2743,7 @@ namespace CS_Sample
 		{
 			TxtPinValue.Text = "";
 			TxtPinValue.BackColor = Color.White;
-			byte DByte = AN21XX.ReadPort(0, USB.clsAN21XX.PortC);
+			byte DByte = AN21XX.ReadPort(0, USB.Ports.PortC);
 			if (AN21XX.I_Error == 0)	{
 				TxtPort.Text = DByte.ToString();
 				TxtPort.ForeColor = Color.Blue;
@@ -2780,10 +2779,9 @@ namespace CS_Sample
 			// Uses Click rather than CheckedChanged. When enabling fails, setting Checked back to
 			// false in code does not call this handler again.
 			if(ChkInt0.Checked)	{
-				// The second argument selects the interrupt: 0x00 is EX0 here and 0x01 is EX1 in
-				// ChkInt1_Click. The counter and label are reset only when enabling reports no
+				// The second argument selects the interrupt: EX0 here and EX1 in ChkInt1_Click. The counter and label are reset only when enabling reports no
 				// error.
-				AN21XX.SetInterrupt(0, 0x00, true);
+				AN21XX.SetInterrupt(0, USB.Interrupt.EX0, true);
 				ShowError(AN21XX.I_Error);
 				if (AN21XX.I_Error == 0)		{
 					LblInt0Cnt.Text = "0";
@@ -2797,7 +2795,7 @@ namespace CS_Sample
 				}
 			}
 			else	{
-				AN21XX.SetInterrupt(0, 0x00, false);
+				AN21XX.SetInterrupt(0, USB.Interrupt.EX0, false);
 				LblInt0Cnt.Text = "";
 				ShowError(AN21XX.I_Error);
 			}
@@ -2806,7 +2804,7 @@ namespace CS_Sample
 		private void ChkInt1_Click(object sender, System.EventArgs e)	
 		{
 			if(ChkInt1.Checked) {
-				AN21XX.SetInterrupt(0, 0x01, true);
+				AN21XX.SetInterrupt(0, USB.Interrupt.EX1, true);
 				ShowError(AN21XX.I_Error);
 				if (AN21XX.I_Error == 0)		{
 					LblInt1Cnt.Text = "0";
@@ -2819,7 +2817,7 @@ namespace CS_Sample
 				}
 			}
 			else {
-				AN21XX.SetInterrupt(0, 0x01, false);
+				AN21XX.SetInterrupt(0, USB.Interrupt.EX1, false);
 				LblInt1Cnt.Text = "";
 				ShowError(AN21XX.I_Error);
 			}
@@ -3146,9 +3144,9 @@ namespace CS_Sample
 			
 			try
 			{
-				// Device number 0x4E lies outside the 0..15 range noted in BtnEnabled_Click. Type
-				// 0x07 is the "C64" entry and 0xA0 is the slave address.
-				byte DByte = AN21XX.EEP_Read(0x4E, 0x07, 0xA0, 0);
+				// Device number 0x4E lies outside the 0..15 range noted in BtnEnabled_Click. 0xA0
+				// is the slave address.
+				AN21XX.EEP_Read(0x4E, USB.EEPType.C64, 0xA0, 0);
 			}
 			catch(USB.DeviceException AN21XX_error)
 			{

@@ -16,7 +16,7 @@ Partial Public Class DLL_Test
 
 		OptAN2131.Checked = True			'IMode_2 default
 		' The combobox needs at least eight items, or setting index 7 throws.
-		CBoxDevType.SelectedIndex = 7		'USB4 default
+		CBoxDevType.SelectedIndex = EEPType.C64		'USB4 default
 		CBoxPin.SelectedIndex = 0			'A0 default
 
 		'wenn ThrowException = True, dann werden im Fehlerfall Exceptions geworfen,
@@ -124,13 +124,13 @@ Partial Public Class DLL_Test
 		If Not AN21XX.GetDeviceEnabled(0, IsEnabled) Then
 			'Device ist disabled -> erstmal enablen
 			If OptAN2131.Checked Then	'IMode_2
-				AN21XX.SetDeviceEnabled(DevNum, "EZUSB", 2, "HD", "")
+				AN21XX.SetDeviceEnabled(DevNum, "EZUSB", MC_Modi.IMode_2, "HD", "")
 			Else
 				If OptAN2135.Checked Then 'IMode_4
-					AN21XX.SetDeviceEnabled(DevNum, "EZUSB", 4, "HD", "")
+					AN21XX.SetDeviceEnabled(DevNum, "EZUSB", MC_Modi.IMode_4, "HD", "")
 				Else
 					If OptAN21XX.Checked Then	'IMode_0
-						AN21XX.SetDeviceEnabled(DevNum, "EZUSB", 0, "HD", "")
+						AN21XX.SetDeviceEnabled(DevNum, "EZUSB", MC_Modi.CommonMode, "HD", "")
 					End If
 				End If
 			End If
@@ -310,119 +310,119 @@ Partial Public Class DLL_Test
 	Private Sub ShowError(ByVal err As Integer)
 
 		'DeviceHandle
-		If (err And 1) = 1 Then
+		If (err And IError.Err_DeviceHandle) = IError.Err_DeviceHandle Then
 			Chck_Err_DeviceHandle.Checked = True
 		Else
 			Chck_Err_DeviceHandle.Checked = False
 		End If
 
 		'DeviceNumber
-		If (err And 2) = 2 Then
+		If (err And IError.Err_DeviceNumber) = IError.Err_DeviceNumber Then
 			Chck_Err_DeviceNumber.Checked = True
 		Else
 			Chck_Err_DeviceNumber.Checked = False
 		End If
 
 		'DriverName
-		If (err And 4) = 4 Then
+		If (err And IError.Err_DriverName) = IError.Err_DriverName Then
 			Chck_Err_DriverName.Checked = True
 		Else
 			Chck_Err_DriverName.Checked = False
 		End If
 
 		'Device is disabled
-		If (err And 8) = 8 Then
+		If (err And IError.Err_IsDisabled) = IError.Err_IsDisabled Then
 			Chck_Err_IsDisabled.Checked = True
 		Else
 			Chck_Err_IsDisabled.Checked = False
 		End If
 
 		'DeviceIOCtl
-		If (err And 16) = 16 Then
+		If (err And IError.Err_DeviceIOCtl) = IError.Err_DeviceIOCtl Then
 			Chck_Err_DeviceIOCtl.Checked = True
 		Else
 			Chck_Err_DeviceIOCtl.Checked = False
 		End If
 
 		'I2CNotAck when reading
-		If (err And 32) = 32 Then
+		If (err And IError.Err_AI2CNotAck) = IError.Err_AI2CNotAck Then
 			Chck_Err_AI2CNotAck.Checked = True
 		Else
 			Chck_Err_AI2CNotAck.Checked = False
 		End If
 
 		'I2CNotAck when writing
-		If (err And 64) = 64 Then
+		If (err And IError.Err_DI2CNotAck) = IError.Err_DI2CNotAck Then
 			Chck_Err_DI2CNotAck.Checked = True
 		Else
 			Chck_Err_DI2CNotAck.Checked = False
 		End If
 
 		'I2CBusError
-		If (err And 128) = 128 Then
+		If (err And IError.Err_I2CBus) = IError.Err_I2CBus Then
 			Chck_Err_I2CBus.Checked = True
 		Else
 			Chck_Err_I2CBus.Checked = False
 		End If
 
 		'Array out of range
-		If (err And 256) = 256 Then
+		If (err And IError.Err_Array) = IError.Err_Array Then
 			Chck_Err_Array.Checked = True
 		Else
 			Chck_Err_Array.Checked = False
 		End If
 
 		'mcMode out of range
-		If (err And 512) = 512 Then
+		If (err And IError.Err_McMode) = IError.Err_McMode Then
 			Chck_Err_McMode.Checked = True
 		Else
 			Chck_Err_McMode.Checked = False
 		End If
 
 		'Pointer error 
-		If (err And 1024) = 1024 Then
+		If (err And IError.Err_Pointer) = IError.Err_Pointer Then
 			Chck_Err_Pointer.Checked = True
 		Else
 			Chck_Err_Pointer.Checked = False
 		End If
 
 		'Download File error 
-		If (err And 2048) = 2048 Then
+		If (err And IError.Err_DownLoadFile) = IError.Err_DownLoadFile Then
 			Chck_Err_DownLoadFile.Checked = True
 		Else
 			Chck_Err_DownLoadFile.Checked = False
 		End If
 
 		'Pin number
-		If (err And 4096) = 4096 Then
+		If (err And IError.Err_PinNumber) = IError.Err_PinNumber Then
 			Chck_Err_PinNumber.Checked = True
 		Else
 			Chck_Err_PinNumber.Checked = False
 		End If
 
 		'EEPromType out of range
-		If (err And 8192) = 8192 Then
+		If (err And IError.Err_EEPType) = IError.Err_EEPType Then
 			Chck_Err_EEPType.Checked = True
 		Else
 			Chck_Err_EEPType.Checked = False
 		End If
 
 		'DelayCount out of range
-		If (err And 16384) = 16384 Then
+		If (err And IError.Err_ClockDelay) = IError.Err_ClockDelay Then
 			Chck_Err_ClockDelay.Checked = True
 		Else
 			Chck_Err_ClockDelay.Checked = False
 		End If
 
 		'interrupt number
-		If (err And 32768) = 32768 Then
+		If (err And IError.Err_InterruptNumber) = IError.Err_InterruptNumber Then
 			Chck_Err_InterruptNumber.Checked = True
 		Else
 			Chck_Err_InterruptNumber.Checked = False
 		End If
 
 		'interrupt handling
-		If (err And 65536) = 65536 Then
+		If (err And IError.Err_InterruptHandling) = IError.Err_InterruptHandling Then
 			Chck_Err_InterruptHandling.Checked = True
 		Else
 			Chck_Err_InterruptHandling.Checked = False

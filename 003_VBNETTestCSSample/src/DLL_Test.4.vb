@@ -408,7 +408,7 @@ Partial Public Class DLL_Test
         ' 2 ^ n is a Double, and CByte turns it into a one-bit mask. For example, index 3 gives 8
         ' (00001000b). Only indexes 0..7 fit in a Byte, and index 8 would give 256.
         Index = CByte(2 ^ CBoxPin.SelectedIndex)        ' Bitmaske: 00000001b, 00000010b, 00000100b ...
-        AN21XX.SetPortPin(CByte(0), CByte(2), Index)
+        AN21XX.SetPortPin(CByte(0), USB.Ports.PortC, Index)
         ShowError(AN21XX.I_Error)
     End Sub
 
@@ -420,7 +420,7 @@ Partial Public Class DLL_Test
         TxtPort.Text = ""                              ' Anzeige für Port leeren
 
         Index = CByte(2 ^ CBoxPin.SelectedIndex)        ' Bitmaske: 00000001b, 00000010b, 00000100b ...
-        AN21XX.ClearPortPin(CByte(0), CByte(2), Index)
+        AN21XX.ClearPortPin(CByte(0), USB.Ports.PortC, Index)
         ShowError(AN21XX.I_Error)
     End Sub
 
@@ -432,7 +432,7 @@ Partial Public Class DLL_Test
         TxtPort.Text = ""                              ' Anzeige für Port leeren
 
         Index = CByte(2 ^ CBoxPin.SelectedIndex)        ' Bitmaske: 00000001b, 00000010b, 00000100b ...
-        PinValue = AN21XX.ReadPortPin(CByte(0), CByte(2), Index)
+        PinValue = AN21XX.ReadPortPin(CByte(0), USB.Ports.PortC, Index)
         If AN21XX.I_Error = 0 Then   ' fehlerfreie Ausführung ?
             ' Only a result of exactly 1 shows High. Any other value, 0 included, shows Low.
             If PinValue = 1 Then
@@ -463,7 +463,7 @@ Partial Public Class DLL_Test
             PValue = 0
             TxtPort.Text = "0"
         End Try
-        AN21XX.SetPortDir(CByte(0), CByte(2), PValue)
+        AN21XX.SetPortDir(CByte(0), USB.Ports.PortC, PValue)
         If AN21XX.I_Error = 0 Then
             ' Green marks the value as sent. It turns black again as soon as the box is edited,
             ' because TxtPort_TextChanged resets the colour.
@@ -486,7 +486,7 @@ Partial Public Class DLL_Test
             PValue = 0
             TxtPort.Text = "0"
         End Try
-        AN21XX.SetPort(CByte(0), CByte(2), PValue)
+        AN21XX.SetPort(CByte(0), USB.Ports.PortC, PValue)
         If AN21XX.I_Error = 0 Then
             TxtPort.ForeColor = Color.Green
         Else
@@ -501,7 +501,7 @@ Partial Public Class DLL_Test
         TxtPinValue.Text = ""                           ' Anzeige für Pin leeren
         TxtPinValue.BackColor = Color.White
 
-        PValue = AN21XX.ReadPort(CByte(0), CByte(2))
+        PValue = AN21XX.ReadPort(CByte(0), USB.Ports.PortC)
         If AN21XX.I_Error = 0 Then
             ' As with the EEPROM byte, Text goes first. Setting it raises TxtPort_TextChanged,
             ' which turns the colour black, and the blue line then overrides that.
@@ -537,7 +537,7 @@ Partial Public Class DLL_Test
         ' Click fires after Checked has already toggled, so Checked here is the state the user
         ' asked for.
         If ChkInt0.Checked Then
-            AN21XX.SetInterrupt(CByte(0), CByte(0), True)
+            AN21XX.SetInterrupt(CByte(0), USB.Interrupt.EX0, True)
             ShowError(AN21XX.I_Error)
             If AN21XX.I_Error = 0 Then   ' fehlerfreie Ausführung ?
                 LblInt0Cnt.Text = "0"
@@ -550,7 +550,7 @@ Partial Public Class DLL_Test
                 LblInt0Cnt.Text = ""
             End If
         Else
-            AN21XX.SetInterrupt(CByte(0), CByte(0), False)
+            AN21XX.SetInterrupt(CByte(0), USB.Interrupt.EX0, False)
             ' The count label is cleared even if disabling reports an error.
             LblInt0Cnt.Text = ""
             ShowError(AN21XX.I_Error)
@@ -563,7 +563,7 @@ Partial Public Class DLL_Test
         If ChkInt1.Checked Then
             ' This is the same sequence as ChkInt0, with interrupt number 1 and its own counter
             ' and label.
-            AN21XX.SetInterrupt(CByte(0), CByte(1), True)
+            AN21XX.SetInterrupt(CByte(0), USB.Interrupt.EX1, True)
             ShowError(AN21XX.I_Error)
             If AN21XX.I_Error = 0 Then
                 LblInt1Cnt.Text = "0"
@@ -574,7 +574,7 @@ Partial Public Class DLL_Test
                 LblInt1Cnt.Text = ""
             End If
         Else
-            AN21XX.SetInterrupt(CByte(0), CByte(1), False)
+            AN21XX.SetInterrupt(CByte(0), USB.Interrupt.EX1, False)
             LblInt1Cnt.Text = ""
             ShowError(AN21XX.I_Error)
         End If

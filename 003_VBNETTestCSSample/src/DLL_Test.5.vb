@@ -96,7 +96,7 @@ Partial Public Class DLL_Test
         ' returns the other handlers to checking I_Error.
         AN21XX.ThrowException = True
         Try
-            Ret = AN21XX.EEP_Read(&H4E, 7, &HA0, 0)
+            Ret = AN21XX.EEP_Read(&H4E, EEPType.C64, &HA0, 0)
         Catch exc As DeviceException
             With exc
                 System.Windows.Forms.MessageBox.Show(.ErrorMessage + Chr(10) + Chr(13) _

@@ -94,9 +94,6 @@ namespace USB
             public byte ZRegDirC;
         }
 
-        // Port C under the name the test programs use.
-        public const Byte PortC = Ports.PortC;
-
         private const int InvalideDeviceHandle = -1;
         /// <summary>
         /// One slot per device number, so valid numbers are 0..31 (0x1F).
