@@ -547,7 +547,7 @@ Partial Public Class DLL_Test
 		'Schreibt einen Block über die Port-Byte-Schnittstelle und zeigt die 
 		'ersten 256 Elemente in einer Combobox an
 
-		Dim ByteCount As Integer = CInt(256)
+		Dim ByteCount As Integer = 256
 		Dim i As Integer
 		Dim ByteValue As Byte = CByte(0)
 
@@ -611,13 +611,13 @@ Partial Public Class DLL_Test
 			' At most 256 entries are listed: 1000 bytes read gives indexes 0 to 255, and 10
 			' bytes gives 0 to 9.
 			Dim m As Integer = 255  'maximale Anzeige
-			If InArray.Length < CInt(256) Then
+			If InArray.Length < 256 Then
 				m = InArray.Length - 1
 			End If
 
 			For i = 0 To m
 				Dim Temp As String = "InArray[" & i.ToString & "] = " & InArray(i).ToString
-				CmbPBBlock.Items.Add(CObj(Temp))
+				CmbPBBlock.Items.Add(Temp)
 			Next
 
 			'erstes Element in der Combobox anzeigen
@@ -859,7 +859,7 @@ Partial Public Class DLL_Test
 
 			For i = 0 To m
 				Dim Temp As String = "InArray[" & i.ToString & "] = " & InArray(i).ToString
-				CmbI2CBlock.Items.Add(CObj(Temp))
+				CmbI2CBlock.Items.Add(Temp)
 			Next
 
 			'erstes Element in der Combobox anzeigen

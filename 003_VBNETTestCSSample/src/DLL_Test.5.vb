@@ -30,8 +30,7 @@ Partial Public Class DLL_Test
             IVal1 = 0
         End Try
         If (0 > IVal1 Or IVal1 > 8192) Then
-            Dim NewMsgBox As System.Windows.Forms.MessageBox
-            NewMsgBox.Show("Zulssiger Wert : 0 .. 8192", "Hinweis !", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("Zulssiger Wert : 0 .. 8192", "Hinweis !", MessageBoxButtons.OK, MessageBoxIcon.Information)
             ' Clearing the box fires this handler again with empty text, which passes.
             TxtRAMByteCnt.Text = ""
         End If
