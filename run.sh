@@ -13,7 +13,7 @@ test)
 	packages=$(dotnet nuget locals global-packages --list | sed 's/^global-packages: //')
 	mono "$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" \
 		tests/*/bin/Debug/net48/*.Tests.dll -noshadow -parallel none ;;
-cs) mono 002_CSSample/src/bin/Debug/net48/CSSample.exe ;;
-vb) mono 003_VBNETTestCSSample/src/bin/Debug/net48/VBNETTestCSSample.exe ;;
+cs) mono CSSample/bin/Debug/net48/CSSample.exe ;;
+vb) mono VBNETTestCSSample/bin/Debug/net48/VBNETTestCSSample.exe ;;
 *) echo "usage: ./run.sh test|cs|vb" >&2; exit 2 ;;
 esac
