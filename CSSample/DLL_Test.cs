@@ -2779,8 +2779,8 @@ namespace CS_Sample
 			// Uses Click rather than CheckedChanged. When enabling fails, setting Checked back to
 			// false in code does not call this handler again.
 			if(ChkInt0.Checked)	{
-				// The second argument selects the interrupt: EX0 here and EX1 in ChkInt1_Click. The counter and label are reset only when enabling reports no
-				// error.
+				// The second argument selects the interrupt: EX0 here and EX1 in ChkInt1_Click. The
+				// counter and label are reset only when enabling reports no error.
 				AN21XX.SetInterrupt(0, USB.Interrupt.EX0, true);
 				ShowError(AN21XX.I_Error);
 				if (AN21XX.I_Error == 0)		{
